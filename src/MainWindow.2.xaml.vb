@@ -1,0 +1,276 @@
+Imports System.Collections.ObjectModel
+Imports System.Data.OleDb
+Imports System.Security.Cryptography
+Imports System.Security.Cryptography.X509Certificates
+Imports Microsoft.Win32
+Imports System.Net.Http
+Imports Microsoft.Web.WebView2.Core
+Imports System.IO.Compression
+
+Imports System.Data.Odbc
+Imports System.Windows.Threading
+
+Imports System.Windows.Ink
+
+
+Partial Public Class MainWindow
+    Inherits System.Windows.Window
+
+    Private m_objTableFormat As Microsoft.Office.Interop.Word.WdTableFormat = Microsoft.Office.Interop.Word.WdTableFormat.wdTableFormatColumns5
+
+    Private m_bIsLoading As Boolean = True
+    Private m_bIsSQLServer As Boolean = False
+    Private m_bForceDorviren_CertificaatID As Boolean = False
+    Private m_bIsProduction As Boolean = False
+    Private m_bOpvragenTeVerwerkenRetourInformatie_HasNewRecords As Boolean = False
+    Private m_bListNeedsRepaint_Actueel As Boolean = False
+    Private m_bListNeedsRepaint_Archief As Boolean = False
+    Private m_bWebSiteOpened As Boolean = False
+
+    Private m_iCurrentVersionTabDents As Integer = 0
+
+    Private m_strCurrentDatabaseNameAndDirectory As String = String.Empty
+    Private m_strAppTitle As String = "TabDents SolveNor"
+    Private m_strRegistryPath As String = String.Empty
+    Private m_strPathHelpFile As String = String.Empty
+    Private m_strConnection As String = String.Empty
+    Private m_strSecurityCertificate_Dorviren As String = String.Empty
+    Private m_strDorviren_CertificaatID As String = String.Empty
+    Private m_strURL_SolveNor_Indienen As String = String.Empty
+    Private m_strURL_SolveNor_Downloaden As String = String.Empty
+
+    Private m_strExtraSmallImageSource As String = "16"
+    Private m_strSmallImageSource As String = "16"
+    Private m_strLargeImageSource As String = "32"
+    Private m_strExtraLargeImageSource As String = "48"
+    Private m_strUserProfile_AppData_Directory_Temp As String = String.Empty
+    Private m_strCurrentUrl As String = String.Empty
+    Private m_strErrorOpening As String = String.Empty
+
+    Private m_lDeclarant_ID As Integer = 0
+
+    ''' <summary>
+    ''' This is evaluated once, when the window is constructed, before the constructor body runs.
+    ''' </summary>
+    Private ReadOnly m_strCurrentPath As String = CurrentPath()
+
+    Public Sub New()
+        InitializeComponent()
+    End Sub
+
+    Friend Property ApplicationTitle As String
+        Get
+            Return m_strAppTitle
+        End Get
+        Set
+            m_strAppTitle = Value
+        End Set
+    End Property
+
+    Friend Property ForceDorviren_CertificaatID As Boolean
+        Get
+            Return m_bForceDorviren_CertificaatID
+        End Get
+        Set
+            m_bForceDorviren_CertificaatID = Value
+        End Set
+    End Property
+
+    Friend Property IsProduction As Boolean
+        Get
+            Return m_bIsProduction
+        End Get
+        Set
+            m_bIsProduction = Value
+        End Set
+    End Property
+
+    Public Property RegistryPath As String
+        Get
+            Return m_strRegistryPath
+        End Get
+        Set
+            m_strRegistryPath = Value
+        End Set
+    End Property
+
+
+    Friend Property URL_SolveNor_Indienen As String
+        Get
+            Return m_strURL_SolveNor_Indienen
+        End Get
+        Set(ByVal value As String)
+            m_strURL_SolveNor_Indienen = value
+        End Set
+    End Property
+
+    Friend Property URL_SolveNor_Downloaden As String
+        Get
+            Return m_strURL_SolveNor_Downloaden
+        End Get
+        Set(ByVal value As String)
+            m_strURL_SolveNor_Downloaden = value
+        End Set
+    End Property
+
+    Friend Property Dorviren_CertificaatID As String
+        Get
+            ' Reading this property can have side effects: a blank or whitespace-only ID calls
+            ' GetSecurityCertificate_Dorviren(True) before returning. The field is then returned as
+            ' it stands. Assign String.Empty rather than Nothing, because Trim on Nothing throws.
+            If m_strDorviren_CertificaatID.Trim = "" Then
+                GetSecurityCertificate_Dorviren(True)
+            End If
+            Return m_strDorviren_CertificaatID
+        End Get
+        Set
+            m_strDorviren_CertificaatID = Value
+        End Set
+    End Property
+
+    Friend Property Dorviren_Bestanden_Actueel As ObservableCollection(Of SolveNor.Request.DorvirenBestand) = New ObservableCollection(Of SolveNor.Request.DorvirenBestand)
+    Friend Property Dorviren_Bestanden_StatusDorviren_Actueel As ObservableCollection(Of SolveNor.Request.DorvirenBestand) = New ObservableCollection(Of SolveNor.Request.DorvirenBestand)
+    Friend Property Dorviren_Bestanden_Archief As ObservableCollection(Of SolveNor.Request.DorvirenBestand) = New ObservableCollection(Of SolveNor.Request.DorvirenBestand)
+    Friend Property Dorviren_Bestanden_StatusDorviren_Archief As ObservableCollection(Of SolveNor.Request.DorvirenBestand) = New ObservableCollection(Of SolveNor.Request.DorvirenBestand)
+    Public Property Dorviren_Bestanden_Download As ObservableCollection(Of SolveNor.Request.DorvirenBestand) = New ObservableCollection(Of SolveNor.Request.DorvirenBestand)
+    Friend Property Dorviren_Bestanden_Indienen As ObservableCollection(Of SolveNor.Request.DorvirenBestand) = New ObservableCollection(Of SolveNor.Request.DorvirenBestand)
+    Friend Property Dorviren_Bestanden_Verzonden As ObservableCollection(Of SolveNor.Request.DorvirenBestand) = New ObservableCollection(Of SolveNor.Request.DorvirenBestand)
+    Friend Property Dorviren_Bestanden_Opvragen As ObservableCollection(Of SolveNor.Request.DorvirenBestand) = New ObservableCollection(Of SolveNor.Request.DorvirenBestand)
+    Friend Property Dorviren_Bestand_Clipboard As SolveNor.Request.DorvirenBestand = New SolveNor.Request.DorvirenBestand
+
+    ''' <summary>
+    ''' This always leaves the window Normal, whatever state the XAML sets. A saved IsMaximized must
+    ''' be applied after this handler runs, or it is overridden.
+    ''' </summary>
+    Private Sub MainWindow_Initialized(sender As Object, e As EventArgs) Handles Me.Initialized
+        Me.WindowState = WindowState.Minimized
+        Ribbon.SelectedIndex = 0
+        Me.WindowState = WindowState.Normal
+    End Sub
+
+    Private Sub MainWindow_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
+        Try
+            SetToolBarButtonsSize()
+            ' Any failure in sizing the toolbar buttons is reported, and the window is still
+            ' activated and focused in Finally. Failures there are ignored.
+            WaitingProgressBar.IsIndeterminate = True
+        Catch ex As Exception
+            ' Err.Description holds the message of the exception caught here.
+            MsgBox("MainWindow_Loaded: " + Err.Description, vbQuestion + vbMsgBoxSetForeground, "TabDents")
+        Finally
+            Try
+                Activate()
+                Focus()
+            Catch ex As Exception
+
+            End Try
+        End Try
+    End Sub
+
+    Private Sub MainWindow_Closed(sender As Object, e As EventArgs) Handles Me.Closed
+        Try
+
+            ' The registry path is joined to "SolveNor" with no separator. RegistryPath must end
+            ' with a backslash to act as a parent key. CreateSubKey opens the key if it exists and
+            ' creates it if not.
+            Dim objRegistryKey_HKCU As RegistryKey = My.Computer.Registry.CurrentUser.CreateSubKey(m_strRegistryPath & "SolveNor")
+            If Not objRegistryKey_HKCU Is Nothing Then
+                Select Case Me.WindowState
+                    ' A minimized window writes no bounds, so the values from the previous close
+                    ' stay in the registry.
+                    Case WindowState.Minimized
+
+                    Case WindowState.Normal
+                        objRegistryKey_HKCU.SetValue("IsMaximized", False)
+                        objRegistryKey_HKCU.SetValue("Left", Me.Left)
+                        objRegistryKey_HKCU.SetValue("Top", Me.Top)
+                        objRegistryKey_HKCU.SetValue("Width", Me.Width)
+                        objRegistryKey_HKCU.SetValue("Height", Me.Height)
+                    Case WindowState.Maximized
+                        ' When maximized, the bounds are saved inset by 180 on each side, so a
+                        ' later non-maximized window sits inside the old area. For example, Left
+                        ' 100 and Width 1400 are stored as Left 280 and Width 1040.
+                        objRegistryKey_HKCU.SetValue("Left", Me.Left + 180)
+                        objRegistryKey_HKCU.SetValue("Top", Me.Top + 180)
+                        objRegistryKey_HKCU.SetValue("Width", Me.Width - 360)
+                        objRegistryKey_HKCU.SetValue("Height", Me.Height - 360)
+                        objRegistryKey_HKCU.SetValue("IsMaximized", True)
+                End Select
+
+                ' SetValue stores anything other than an Int32 as a string. These Boolean values
+                ' land as "True" or "False", and the widths and positions as decimal text, so
+                ' readers must parse them.
+                objRegistryKey_HKCU.SetValue("SendNotification_Results_Negative", chkSendNotification_Results_Negative.IsChecked)
+                objRegistryKey_HKCU.SetValue("SendNotification_Results_All", chkSendNotification_Results_All.IsChecked)
+                objRegistryKey_HKCU.SetValue("BrowserType", chkBrowserType.IsChecked)
+                objRegistryKey_HKCU.SetValue("UseDate", chkDate.IsChecked)
+
+                objRegistryKey_HKCU.SetValue("Tab_Actueel_Sort_Descending_2025", Tab_Actueel_Group_Sorteren_RibbonRadioButton_SortDescending.IsChecked)
+                objRegistryKey_HKCU.SetValue("Tab_Archief_Sort_Descending_2025", Tab_Archief_Group_Sorteren_RibbonRadioButton_SortDescending.IsChecked)
+
+                ' ColumnDefinitions(2) needs at least three columns in each grid, or indexing
+                ' throws. ActualWidth is the rendered width, not the declared one.
+                objRegistryKey_HKCU.SetValue("Splitter_Actueel_Vertical", gridVerzondenDeclaraties_Actueel.ColumnDefinitions(2).ActualWidth)
+                objRegistryKey_HKCU.SetValue("Splitter_Archief_Vertical", gridVerzondenDeclaraties_Archief.ColumnDefinitions(2).ActualWidth)
+
+                ' Production and test settings use separate value names, so switching environments
+                ' never overwrites the other environment's URLs, address, referral or start dates.
+                If IsProduction = True Then
+                    objRegistryKey_HKCU.SetValue("URLIndienen_2024", txtURLIndienen.Text.Trim)
+                    objRegistryKey_HKCU.SetValue("URLDownloaden_2024", txtURLDownloaden.Text.Trim)
+                    objRegistryKey_HKCU.SetValue("EmailAddress", txtEMailAddress.Text.Trim)
+                    objRegistryKey_HKCU.SetValue("Referral", txtReferal.Text.Trim)
+
+                    ' The start-date text is saved untrimmed, unlike the URL, address and referral
+                    ' values above.
+                    objRegistryKey_HKCU.SetValue("Tab_Actueel_Vanaf_2025", txtTab_Actueel_Group_Selectie_Vanaf.Text)
+                    objRegistryKey_HKCU.SetValue("Tab_Archief_Vanaf_2025", txtTab_Archief_Group_Selectie_Vanaf.Text)
+                Else
+                    objRegistryKey_HKCU.SetValue("URLIndienenTest_2024", txtURLIndienen.Text.Trim)
+                    objRegistryKey_HKCU.SetValue("URLDownloadenTest_2024", txtURLDownloaden.Text.Trim)
+                    objRegistryKey_HKCU.SetValue("EmailAddressTest", txtEMailAddress.Text.Trim)
+                    objRegistryKey_HKCU.SetValue("ReferralTest", txtReferal.Text.Trim)
+
+                    objRegistryKey_HKCU.SetValue("Tab_ActueelTest_Vanaf_2025", txtTab_Actueel_Group_Selectie_Vanaf.Text)
+                    objRegistryKey_HKCU.SetValue("Tab_ArchiefTest_Vanaf_2025", txtTab_Archief_Group_Selectie_Vanaf.Text)
+                End If
+
+            End If
+
+
+            ' This runs even if the first key came back Nothing. One Try covers every write, so
+            ' the first failing SetValue skips all the writes after it.
+            objRegistryKey_HKCU = My.Computer.Registry.CurrentUser.CreateSubKey(m_strRegistryPath & "FormInvoiceInsurance")
+
+            ' CShort is not Int32, so the value is stored as a string. A combo box with nothing
+            ' selected gives -1.
+            objRegistryKey_HKCU.SetValue("TableFormat", CShort(cboTableFormat_Actueel.SelectedIndex))
+
+        Catch ex As Exception
+            MsgBox("MainWindow_Closed: " + Err.Description, vbQuestion + vbMsgBoxSetForeground, "TabDents")
+        Finally
+            ' This runs whether or not saving succeeded, and drops the window's references to its
+            ' data sets.
+            DataSetRetourInformatie_Actueel = Nothing
+            DataSetRetourInformatie_Archief = Nothing
+            DataTableRetourInformatie_Actueel = Nothing
+            DataTableRetourInformatie_Archief = Nothing
+            DataSetToTest = Nothing
+            DataSetInsuranceNames = Nothing
+            DataSetMZ302ReturnCodes = Nothing
+
+            DataSetTableFormat = Nothing
+
+            ' A failure closing either window is ignored. If the first Close throws, the second
+            ' window is not closed.
+            Try
+                My.Windows.windowAbout.Close()
+                My.Windows.windowsWebSiteSolveNor.Close()
+            Catch ex As Exception
+
+            End Try
+
+        End Try
+    End Sub
+
+End Class
