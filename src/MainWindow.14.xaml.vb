@@ -20,7 +20,7 @@ Partial Public Class MainWindow
             ' Only Yes restarts the site. No, Cancel and closing the box keep m_bWebSiteOpened
             ' True, so the open step below is skipped but the browser is still shown again.
             If MessageBoxResult.Yes = MessageBox.Show("De website is al geopend, maar kan worden afgesloten en worden herstart." & System.Environment.NewLine & System.Environment.NewLine & "LET OP: De toegangscode tot de Dorviren website moet (mogelijk) opnieuw worden opgegeven!", "TabDents", MessageBoxButton.YesNoCancel, MessageBoxImage.Information, MessageBoxResult.Cancel) Then
-                Call Await WaitingProgressBar_Show()
+                Await WaitingProgressBar_Show()
 
                 ' Clearing the flag is what lets the block below reopen the site.
                 m_bWebSiteOpened = False
@@ -42,7 +42,7 @@ Partial Public Class MainWindow
         End If
 
         If Not m_bWebSiteOpened Then
-            Call Await WaitingProgressBar_Show()
+            Await WaitingProgressBar_Show()
 
             ' The flag is set only on success, so after a failed open the next refresh tries
             ' again.
@@ -66,7 +66,7 @@ Partial Public Class MainWindow
         Dim bCheckEDP As Boolean = False
 
         Try
-            Call Await WaitingProgressBar_Show()
+            Await WaitingProgressBar_Show()
 
             ' A stored error address is reopened directly instead of restarting the whole site.
             If m_strErrorOpening <> "" Then
@@ -109,13 +109,13 @@ Partial Public Class MainWindow
     End Sub
 
     Private Async Sub cmdWebSite_Close_Click(ByVal sender As Object, ByVal e As RoutedEventArgs) Handles cmdWebSite_Close.Click
-        Call Await HideWebSiteDorviren()
+        Await HideWebSiteDorviren()
 
     End Sub
 
     Private Async Sub cmdWebSite_Close_MouseUp(ByVal sender As Object, ByVal e As Input.MouseButtonEventArgs) Handles cmdWebSite_Close.MouseUp
 
-        Call Await HideWebSiteDorviren()
+        Await HideWebSiteDorviren()
 
     End Sub
 
@@ -126,7 +126,7 @@ Partial Public Class MainWindow
             Dim bCheckIsAlive As Boolean = False
             Dim strErrorMessage As String = String.Empty
 
-            Call Await WaitingProgressBar_Show()
+            Await WaitingProgressBar_Show()
 
 
             strTextCheckIsAlive += "Opvragen te verwerken retourinformatie..."

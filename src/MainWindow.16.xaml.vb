@@ -118,7 +118,7 @@ Partial Public Class MainWindow
 
                         Dim downloadUri As Uri = bericht.Basisgegevens.Payload.URL
                         Dim fileSize As Long = bericht.Basisgegevens.Payload.Grootte
-                        Dim fileCheckSum As Byte() = bericht.Basisgegevens.Payload.Checksum
+                        Dim fileCheckSum As Checksum = bericht.Basisgegevens.Payload.Checksum
                         Dim nationaleIdentiteit As Object = Nothing
                         If bericht.Basisgegevens.BerichtInfo IsNot Nothing Then
                             nationaleIdentiteit = bericht.Basisgegevens.BerichtInfo.URL

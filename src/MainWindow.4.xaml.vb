@@ -32,8 +32,6 @@ Imports System.Xml.Schema
 Partial Public Class MainWindow
     Inherits System.Windows.Window
 
-    Const m_strAppTitle As String = "MeldaVik"
-
 #Region "Functions"
     'Functies
 

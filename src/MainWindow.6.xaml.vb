@@ -12,13 +12,6 @@ Imports SolveNor.GlobalModule_Crypt
 Partial Public Class MainWindow
     Inherits System.Windows.Window
 
-    Friend Property Dorviren_Bestanden_Actueel As ObservableCollection(Of SolveNor.Request.DorvirenBestand)
-    Friend Property Dorviren_Bestanden_StatusDorviren_Actueel As ObservableCollection(Of SolveNor.Request.DorvirenBestand)
-    Friend Property Dorviren_Bestanden_Archief As ObservableCollection(Of SolveNor.Request.DorvirenBestand)
-    Friend Property Dorviren_Bestanden_StatusDorviren_Archief As ObservableCollection(Of SolveNor.Request.DorvirenBestand)
-    Public Property Dorviren_Bestanden_Download As ObservableCollection(Of SolveNor.Request.DorvirenBestand)
-    Friend Property Dorviren_Bestanden_Opvragen As ObservableCollection(Of SolveNor.Request.DorvirenBestand)
-
 #Region " Scherm elementen vullen "
 
     ''' <summary>
@@ -34,7 +27,7 @@ Partial Public Class MainWindow
                     .dorvirenBestanden = Dorviren_Bestanden_Opvragen
                     ' Set before ListItems_SetColumnWidth, because this list sizes its status
                     ' column from the regular-font width rather than the bold one.
-                    .Declaratie_FontStyle_Bold = Drawing.FontStyle.Regular
+                    .Declaratie_FontStyle_Bold = System.Drawing.FontStyle.Regular
                     .ListItems_SetColumnWidth()
                     ' ListItems_Sorteren returns the collection that replaces the property.
                     ' ItemsSource must be assigned after this line, or the list stays bound to the
@@ -121,7 +114,7 @@ Partial Public Class MainWindow
                     .dorvirenBestanden = Dorviren_Bestanden_Download
                     ' As with the request list, the regular style must be set before widths are
                     ' measured.
-                    .Declaratie_FontStyle_Bold = Drawing.FontStyle.Regular
+                    .Declaratie_FontStyle_Bold = System.Drawing.FontStyle.Regular
                     .ListItems_SetColumnWidth()
                     Dorviren_Bestanden_Download = .ListItems_Sorteren(SolveNor.Request.DorvirenBestand.BestandComparer.CompareType.Declaratie_ID_MeldaVik_As_String, SortType_Actueel)
                 End With

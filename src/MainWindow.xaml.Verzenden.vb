@@ -13,14 +13,6 @@ Imports System.Windows.Media.Imaging
 Partial Public Class MainWindow
     Inherits Window
 
-#Region "Declarations INDIENEN"
-
-    Friend Property URL_SolveNor_Indienen As String
-
-    Friend Property Dorviren_Bestanden_Verzonden As ObservableCollection(Of Request.DorvirenBestand)
-
-#End Region   ' Declarations
-
 #Region "Subs and functions INDIENEN"
 
     ''' <summary>

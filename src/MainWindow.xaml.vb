@@ -249,40 +249,4 @@ Partial Public Class MainWindow
   Friend WithEvents lstVerzondenDeclaraties_Archief As ListView
   Friend WithEvents gridVerzondenDeclaraties_StatusDorviren_Archief As Grid
   Friend WithEvents lblVerzondenDeclaraties_StatusDorviren_Archief As Label
-  Friend WithEvents lstVerzondenDeclaraties_StatusDorviren_Archief As ListView
-  Friend WithEvents gridVerzondenDeclaraties_RetourInformatie_Archief As Grid
-  Friend WithEvents txtVerzondenDeclaraties_RetourInformatie_Archief As TextBlock
-  Friend WithEvents datagridVerzondenDeclaraties_RetourInformatie_Archief As DataGrid
-  Friend WithEvents DatagridVerzondenDeclaraties_RetourInformatie_Archief_XML As DataGrid
-  Friend WithEvents gridWebSiteDorviren As Grid
-  Friend WithEvents cmdWebSite_Navigate_Left As Button
-  Friend WithEvents imgInzicht_Navigate_Left As Image
-  Friend WithEvents textblockInzicht_ConnectionStatus As TextBlock
-  Friend WithEvents cmdWebSite_Close As Button
-  Friend WithEvents imgInzicht_Close As Image
-  Friend WithEvents cmdWebSite_Refresh As Button
-  Friend WithEvents imgInzicht_Refresh As Image
-  Friend WithEvents cmdWebSite_Navigate_Right As Button
-  Friend WithEvents imgInzicht_Navigate_Right As Image
-  Friend WithEvents gridWebSite As Grid
-  ''' <summary>
-  ''' Two browser controls are declared: the WebView2 control and the older WPF WebBrowser. The
-  ''' WebView2 control needs the WebView2 Runtime on the machine. Its CoreWebView2 is Nothing until
-  ''' EnsureCoreWebView2Async has completed, so navigation through CoreWebView2 must wait for that.
-  ''' </summary>
-  Friend WithEvents WebBrowser_Dorviren As Microsoft.Web.WebView2.Wpf.WebView2
-  Friend WithEvents WebBrowser_Dorviren_Oud As WebBrowser
-  Friend WithEvents lblStartUpWebSite As Label
-  Friend WithEvents StatusBar As Primitives.StatusBar
-  Friend WithEvents Info_Main As Primitives.StatusBarItem
-  Friend WithEvents imgStatusbar_CurrentStatus As Image
-  Friend WithEvents lblStatusBarAccesstext As Label
-  Friend WithEvents Info_Site As Primitives.StatusBarItem
-  Friend WithEvents imgStatusbar_Site As Image
-  Friend WithEvents lblStatusBarWebSite As Label
-  Friend WithEvents WaitingProgressBar As ProgressBar
-  Friend WithEvents imgStatusbar_BrowserStatus As Image
-  Friend WithEvents lblStatusBar_Browser As Label
-  Friend WithEvents imgStatusbar_LogIn_Lock As Image
-  Friend WithEvents lblStatusbar_LogIn_Status As Label
 End Class
