@@ -108,8 +108,8 @@ Partial Public Class MainWindow
                                        .Declaratie_ConversatieId = conversatieID,
                                        .Declaratie_ID_Dorviren_As_String = iPosStart_Conversatie_ID,
                                        .Declaratie_Status_As_String = "",
-                                       .Declaratie_ID_TabDents_As_Long = declID_TabDents_Long,
-                                       .Declaratie_ID_TabDents_As_String = declID_TabDents_String
+                                       .Declaratie_ID_MeldaVik_As_Long = declID_TabDents_Long,
+                                       .Declaratie_ID_MeldaVik_As_String = declID_TabDents_String
                                        })
 
                 iBestanden += 1
@@ -124,13 +124,13 @@ Partial Public Class MainWindow
 
                     ' Sorting returns the collection that is then bound. ItemsSource is reassigned
                     ' because the field now refers to that result.
-                    Dorviren_Bestanden_Indienen = Dorviren_Retour_Archief.ListItems_Sorteren(Request.DorvirenBestand.BestandComparer.CompareType.Declaratie_ID_TabDents_As_String, SortType_Actueel)
+                    Dorviren_Bestanden_Indienen = Dorviren_Retour_Archief.ListItems_Sorteren(Request.DorvirenBestand.BestandComparer.CompareType.Declaratie_ID_MeldaVik_As_String, SortType_Actueel)
 
                     .ItemsSource = Dorviren_Bestanden_Indienen
                     Dim gv = CType(.View, GridView)
                     ' Count > 0 above keeps index 0 valid. Column 1 is sized from the first item
                     ' after sorting, plus 10 units of padding.
-                    gv.Columns(1).Width = Dorviren_Bestanden_Indienen(0).Width_Declaratie_ID_TabDents + 10
+                    gv.Columns(1).Width = Dorviren_Bestanden_Indienen(0).Width_Declaratie_ID_MeldaVik + 10
                     .Items.Refresh()
 
                     .BringIntoView()

@@ -160,7 +160,7 @@ Partial Public Class MainWindow
                                 ' The same TabDents number under a different conversation id means
                                 ' the claim was resubmitted. The status shows the earlier of the
                                 ' two creation times.
-                                If item.Declaratie_ID_TabDents_As_Long = lDeclID_TabDents_As_Long AndAlso strConversatieId <> "" Then
+                                If item.Declaratie_ID_MeldaVik_As_Long = lDeclID_TabDents_As_Long AndAlso strConversatieId <> "" Then
                                     If item.Declaratie_ConversatieId <> strConversatieId Then
                                         If item.Declaratie_CreationTime > file.CreationTime Then
                                             strStatus = "Opnieuw ingediend op " & Format(file.CreationTime, "dd-MM-yyyy HH:mm:ss")
@@ -169,7 +169,7 @@ Partial Public Class MainWindow
                                             strStatus = "Opnieuw ingediend op " & Format(item.Declaratie_CreationTime, "dd-MM-yyyy HH:mm:ss")
                                             Exit For
                                         End If
-                                    ElseIf item.Declaratie_ID_TabDents_As_String = strDeclID_TabDents_As_String Then
+                                    ElseIf item.Declaratie_ID_MeldaVik_As_String = strDeclID_TabDents_As_String Then
                                         ' typisch het geval na resend van op statusvecozo gefald. Status is gewoon weer op de sent <-> received status, bvb "Niet geleverd".
                                         strStatus = "Opnieuw ingediend op " & Format(item.Declaratie_CreationTime, "dd-MM-yyyy HH:mm:ss")
                                     End If
@@ -184,8 +184,8 @@ Partial Public Class MainWindow
                                     .Declaratie_ConversatieId = strConversatieId,
                                     .Declaratie_ID_Dorviren_As_String = strDeclID,
                                     .Declaratie_Status_As_String = strStatus,
-                                    .Declaratie_ID_TabDents_As_Long = lDeclID_TabDents_As_Long,
-                                    .Declaratie_ID_TabDents_As_String = strDeclID_TabDents_As_String,
+                                    .Declaratie_ID_MeldaVik_As_Long = lDeclID_TabDents_As_Long,
+                                    .Declaratie_ID_MeldaVik_As_String = strDeclID_TabDents_As_String,
                                     .Declaratie_CreationTime = file.CreationTime
                                 })
                         End If
@@ -200,9 +200,9 @@ Partial Public Class MainWindow
                         For Each item As SolveNor.Request.DorvirenBestand In Dorviren_Bestanden_Archief
                             If item.Declaratie_ConversatieId = strConversatieId And strConversatieId <> "" Then
                                 bAlGecontroleerd = True
-                            ElseIf item.Declaratie_ID_TabDents_As_Long = lDeclID_TabDents_As_Long Then
+                            ElseIf item.Declaratie_ID_MeldaVik_As_Long = lDeclID_TabDents_As_Long Then
                                 bAlGecontroleerd = True
-                            ElseIf item.Declaratie_ID_TabDents_As_String = strDeclID_TabDents_As_String Then
+                            ElseIf item.Declaratie_ID_MeldaVik_As_String = strDeclID_TabDents_As_String Then
                                 bAlGecontroleerd = True
                             End If
                             If bAlGecontroleerd Then
@@ -223,12 +223,12 @@ Partial Public Class MainWindow
                     oDorvirenBestanden.ListItems_SetColumnWidth()
                     ' Sorting returns a new collection, so the field is reassigned before it is
                     ' bound as ItemsSource.
-                    Dorviren_Bestanden_Archief = oDorvirenBestanden.ListItems_Sorteren(SolveNor.Request.DorvirenBestand.BestandComparer.CompareType.Declaratie_ID_TabDents_As_String, SortType_Archief)
+                    Dorviren_Bestanden_Archief = oDorvirenBestanden.ListItems_Sorteren(SolveNor.Request.DorvirenBestand.BestandComparer.CompareType.Declaratie_ID_MeldaVik_As_String, SortType_Archief)
                     .ItemsSource = Dorviren_Bestanden_Archief
                     With CType(.View, GridView)
                         ' Widths are read from the first item only, after
                         ' ListItems_SetColumnWidth. Item(0) exists because Count > 0 was checked.
-                        .Columns(1).Width = CType(Dorviren_Bestanden_Archief.Item(0).Width_Declaratie_ID_TabDents + 0, Double)
+                        .Columns(1).Width = CType(Dorviren_Bestanden_Archief.Item(0).Width_Declaratie_ID_MeldaVik + 0, Double)
                         .Columns(2).Width = CType(Dorviren_Bestanden_Archief.Item(0).Width_Declaratie_ID_Bold + 2, Double)
                         .Columns(3).Width = CType(Dorviren_Bestanden_Archief.Item(0).Width_Declaratie_Status_Bold + 1, Double)
                     End With

@@ -59,11 +59,11 @@ Partial Public Class MainWindow
 
             ' These casts assume the list holds DorvirenBestand items. They sit outside the Try
             ' block, so a failure here is not caught by the handler below.
-            Me.lblVerzondenDeclaraties_Actueel.Content = String.Format("{0} verzonden declaraties. Van de geselecteerde declaratie: {1} staat het Dorviren ID in het klembord", Me.lstVerzondenDeclaraties_Actueel.Items.Count.ToString, CType(Me.lstVerzondenDeclaraties_Actueel.SelectedValue, DorvirenBestand).Declaratie_ID_TabDents_As_String)
+            Me.lblVerzondenDeclaraties_Actueel.Content = String.Format("{0} verzonden declaraties. Van de geselecteerde declaratie: {1} staat het Dorviren ID in het klembord", Me.lstVerzondenDeclaraties_Actueel.Items.Count.ToString, CType(Me.lstVerzondenDeclaraties_Actueel.SelectedValue, DorvirenBestand).Declaratie_ID_MeldaVik_As_String)
             Me.Tab_Actueel_Group_Archief_Button_NaarArchief.IsEnabled = True
-            Me.Tab_Actueel_Group_Archief_Button_NaarArchief.ToolTip = String.Format("Plaatst geselecteerde declaratie {0} in het archief", CType(Me.lstVerzondenDeclaraties_Actueel.SelectedValue, DorvirenBestand).Declaratie_ID_TabDents_As_String)
+            Me.Tab_Actueel_Group_Archief_Button_NaarArchief.ToolTip = String.Format("Plaatst geselecteerde declaratie {0} in het archief", CType(Me.lstVerzondenDeclaraties_Actueel.SelectedValue, DorvirenBestand).Declaratie_ID_MeldaVik_As_String)
             Me.Tab_Actueel_Group_Dorviren_Button_Dorviren.IsEnabled = True
-            Me.Tab_Actueel_Group_Dorviren_Button_Dorviren.ToolTip = String.Format("Raadplegen status van declaratie {0}", CType(Me.lstVerzondenDeclaraties_Actueel.SelectedValue, DorvirenBestand).Declaratie_ID_TabDents_As_String)
+            Me.Tab_Actueel_Group_Dorviren_Button_Dorviren.ToolTip = String.Format("Raadplegen status van declaratie {0}", CType(Me.lstVerzondenDeclaraties_Actueel.SelectedValue, DorvirenBestand).Declaratie_ID_MeldaVik_As_String)
 
             Try
 
@@ -100,7 +100,7 @@ Partial Public Class MainWindow
                                 ' The column widths come from item 0, which the Count > 0 check
                                 ' keeps valid. The added 0, 4 and 1 pixels are extra room per
                                 ' column.
-                                CType(.View, GridView).Columns(1).Width = Me.Dorviren_Bestanden_Actueel(0).Width_Declaratie_ID_TabDents + 0
+                                CType(.View, GridView).Columns(1).Width = Me.Dorviren_Bestanden_Actueel(0).Width_Declaratie_ID_MeldaVik + 0
                                 CType(.View, GridView).Columns(2).Width = Me.Dorviren_Bestanden_Actueel(0).Width_Declaratie_ID_Bold + 4
                                 CType(.View, GridView).Columns(3).Width = Me.Dorviren_Bestanden_Actueel(0).Width_Declaratie_Status_Bold + 1
                                 .Items.Refresh()
@@ -137,7 +137,7 @@ Partial Public Class MainWindow
                             ' Only the first matching PDF is used. Dir returns just the file name,
                             ' not the full path.
                             Dim file_PDF As String = Dir(pdf_files(0)).ToString().Trim()
-                            Me.Tab_Actueel_Group_PDF_Button_PDF.ToolTip = "PDF openen met declaratie " & CType(Me.lstVerzondenDeclaraties_Actueel.SelectedValue, DorvirenBestand).Declaratie_ID_TabDents_As_String
+                            Me.Tab_Actueel_Group_PDF_Button_PDF.ToolTip = "PDF openen met declaratie " & CType(Me.lstVerzondenDeclaraties_Actueel.SelectedValue, DorvirenBestand).Declaratie_ID_MeldaVik_As_String
                             ' If the text is still the placeholder, it is replaced instead of
                             ' appended. The InStr check is case-sensitive and stops the same file
                             ' being listed twice.
@@ -176,7 +176,7 @@ Partial Public Class MainWindow
                     Else
                         If extrainfo_files.Length > 0 Then
                             Dim file_ExtraInfo As String = Dir(extrainfo_files(0)).ToString().Trim()
-                            Me.Tab_Actueel_Group_ExtraInfo_Button_ExtraInfo.ToolTip = "Extra informatie openen met declaratie " & CType(Me.lstVerzondenDeclaraties_Actueel.SelectedValue, DorvirenBestand).Declaratie_ID_TabDents_As_String
+                            Me.Tab_Actueel_Group_ExtraInfo_Button_ExtraInfo.ToolTip = "Extra informatie openen met declaratie " & CType(Me.lstVerzondenDeclaraties_Actueel.SelectedValue, DorvirenBestand).Declaratie_ID_MeldaVik_As_String
                             If strRead = m_strGeenRetourInformatie Then
                                 strRead = "Extra informatie beschikbaar: " & file_ExtraInfo
                             Else

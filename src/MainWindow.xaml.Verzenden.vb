@@ -264,17 +264,17 @@ Partial Public Class MainWindow
                     If Dorviren_Bestanden_Verzonden Is Nothing Then
                         Dorviren_Bestanden_Verzonden = New ObservableCollection(Of Request.DorvirenBestand)()
                     End If
-                    Dorviren_Bestanden_Verzonden.Add(New Request.DorvirenBestand With {.Declaratie_FontStyle = "Normal", .Declaratie_FileName = strFileName, .Declaratie_BodyTekst = strBodyTekst, .Declaratie_ConversatieId = strConversatieId, .Declaratie_ID_Dorviren_As_String = strDorvirenId, .Declaratie_Status_As_String = "Verzonden", .Declaratie_ID_TabDents_As_Long = lDeclaratieIdTabDents, .Declaratie_ID_TabDents_As_String = strDeclaratieIdTabDents})
+                    Dorviren_Bestanden_Verzonden.Add(New Request.DorvirenBestand With {.Declaratie_FontStyle = "Normal", .Declaratie_FileName = strFileName, .Declaratie_BodyTekst = strBodyTekst, .Declaratie_ConversatieId = strConversatieId, .Declaratie_ID_Dorviren_As_String = strDorvirenId, .Declaratie_Status_As_String = "Verzonden", .Declaratie_ID_MeldaVik_As_Long = lDeclaratieIdTabDents, .Declaratie_ID_MeldaVik_As_String = strDeclaratieIdTabDents})
                     lstVerzonden.Visibility = System.Windows.Visibility.Visible
                     lblVerzonden.Content = "Nieuw verzonden declaraties"
                     With lstVerzonden
                         If Dorviren_Bestanden_Verzonden.Count > 0 Then
                             Dim bestanden As New Request.DorvirenBestanden With {.dorvirenBestanden = Dorviren_Bestanden_Verzonden, .Declaratie_FontStyle_Bold = System.Drawing.FontStyle.Regular}
                             bestanden.ListItems_SetColumnWidth()
-                            Dorviren_Bestanden_Verzonden = bestanden.ListItems_Sorteren(Request.DorvirenBestand.BestandComparer.CompareType.Declaratie_ID_TabDents_As_String, SortType_Actueel)
+                            Dorviren_Bestanden_Verzonden = bestanden.ListItems_Sorteren(Request.DorvirenBestand.BestandComparer.CompareType.Declaratie_ID_MeldaVik_As_String, SortType_Actueel)
                             .ItemsSource = Dorviren_Bestanden_Verzonden
                             With CType(.View, GridView).Columns
-                                .Item(1).Width = Dorviren_Bestanden_Verzonden(0).Width_Declaratie_ID_TabDents + 3
+                                .Item(1).Width = Dorviren_Bestanden_Verzonden(0).Width_Declaratie_ID_MeldaVik + 3
                                 .Item(2).Width = Dorviren_Bestanden_Verzonden(0).Width_Declaratie_Status_Regular + 0
                             End With
                             .Items.Refresh()

@@ -37,7 +37,7 @@ Implements IObservable
                         With bestand
                             ' Cell text is measured at 12 px in the list's style, and only the
                             ' widest value per column is kept.
-                            Dim declaratieWidth As Single = grafischObject.MeasureString(.Declaratie_ID_TabDents_As_String, New Font("Segoe UI", 12, declaratieFontStyle, GraphicsUnit.Pixel)).Width
+                            Dim declaratieWidth As Single = grafischObject.MeasureString(.Declaratie_ID_MeldaVik_As_String, New Font("Segoe UI", 12, declaratieFontStyle, GraphicsUnit.Pixel)).Width
                             If declaratieWidth > declaratie_ID_TabDents_As_String_Width Then declaratie_ID_TabDents_As_String_Width = declaratieWidth
                             declaratieWidth = grafischObject.MeasureString(.Declaratie_ID_As_String, New Font("Segoe UI", 12, declaratieFontStyle, GraphicsUnit.Pixel)).Width
                             If declaratieWidth > declaratie_ID_As_String_Width Then declaratie_ID_As_String_Width = declaratieWidth
@@ -69,7 +69,7 @@ Implements IObservable
                     For Each bestand In Me.dorvirenBestanden
                         If bestand IsNot Nothing Then
                             With bestand
-                                .Width_Declaratie_ID_TabDents = declaratie_ID_TabDents_As_String_Width
+                                .Width_Declaratie_ID_MeldaVik = declaratie_ID_TabDents_As_String_Width
                                 .Width_Declaratie_ID_Bold = declaratie_ID_As_String_Width
                                 .Width_Declaratie_Status_Bold = declaratie_Status_As_String_Width
                             End With
@@ -79,7 +79,7 @@ Implements IObservable
                     For Each bestand In Me.dorvirenBestanden
                         If bestand IsNot Nothing Then
                             With bestand
-                                .Width_Declaratie_ID_TabDents = declaratie_ID_TabDents_As_String_Width
+                                .Width_Declaratie_ID_MeldaVik = declaratie_ID_TabDents_As_String_Width
                                 .Width_Declaratie_ID_Regular = declaratie_ID_As_String_Width
                                 .Width_Declaratie_Status_Regular = declaratie_Status_As_String_Width
                             End With
@@ -98,8 +98,8 @@ Implements IObservable
     ''' </summary>
     Public Function ListItems_Sorteren(ByVal compareType As DorvirenBestand.BestandComparer.CompareType, ByVal sortType As DorvirenBestand.BestandComparer.SortType) As ObjectModel.ObservableCollection(Of DorvirenBestand) Implements IObservable.ListItems_Sorteren
         Try
-            ' Any sortType other than Ascending sorts descending.
-            If sortType = DorvirenBestand.BestandComparer.SortType.Ascending Then
+            ' Any sortType other than Ascendens sorts descending.
+            If sortType = DorvirenBestand.BestandComparer.SortType.Ascendens Then
                 Select Case compareType
                     Case SolveNor.Request.DorvirenBestand.BestandComparer.CompareType.Declaratie_Status_As_String
                         ' OrderBy is stable, so items with equal keys keep their relative order.
@@ -107,12 +107,12 @@ Implements IObservable
                         ' Nothing item throws inside the Try and the unsorted collection is
                         ' returned.
                         Return New ObjectModel.ObservableCollection(Of DorvirenBestand)(Me.dorvirenBestanden.OrderBy(Function(x) x.Declaratie_Status_As_String))
-                    Case SolveNor.Request.DorvirenBestand.BestandComparer.CompareType.Declaratie_ID_TabDents_As_Long
-                        Return New ObjectModel.ObservableCollection(Of DorvirenBestand)(Me.dorvirenBestanden.OrderBy(Function(x) x.Declaratie_ID_TabDents_As_Long))
-                    Case SolveNor.Request.DorvirenBestand.BestandComparer.CompareType.Declaratie_ID_TabDents_As_String
+                    Case SolveNor.Request.DorvirenBestand.BestandComparer.CompareType.Declaratie_ID_MeldaVik_As_Long
+                        Return New ObjectModel.ObservableCollection(Of DorvirenBestand)(Me.dorvirenBestanden.OrderBy(Function(x) x.Declaratie_ID_MeldaVik_As_Long))
+                    Case SolveNor.Request.DorvirenBestand.BestandComparer.CompareType.Declaratie_ID_MeldaVik_As_String
                         ' String keys sort as text, so "10" comes before "9". The _As_Long key
                         ' gives numeric order.
-                        Return New ObjectModel.ObservableCollection(Of DorvirenBestand)(Me.dorvirenBestanden.OrderBy(Function(x) x.Declaratie_ID_TabDents_As_String))
+                        Return New ObjectModel.ObservableCollection(Of DorvirenBestand)(Me.dorvirenBestanden.OrderBy(Function(x) x.Declaratie_ID_MeldaVik_As_String))
                     Case Else
                         Return Me.dorvirenBestanden
                 End Select
@@ -120,10 +120,10 @@ Implements IObservable
                 Select Case compareType
                     Case SolveNor.Request.DorvirenBestand.BestandComparer.CompareType.Declaratie_Status_As_String
                         Return New ObjectModel.ObservableCollection(Of DorvirenBestand)(Me.dorvirenBestanden.OrderByDescending(Function(x) x.Declaratie_Status_As_String))
-                    Case SolveNor.Request.DorvirenBestand.BestandComparer.CompareType.Declaratie_ID_TabDents_As_Long
-                        Return New ObjectModel.ObservableCollection(Of DorvirenBestand)(Me.dorvirenBestanden.OrderByDescending(Function(x) x.Declaratie_ID_TabDents_As_Long))
-                    Case SolveNor.Request.DorvirenBestand.BestandComparer.CompareType.Declaratie_ID_TabDents_As_String
-                        Return New ObjectModel.ObservableCollection(Of DorvirenBestand)(Me.dorvirenBestanden.OrderByDescending(Function(x) x.Declaratie_ID_TabDents_As_String))
+                    Case SolveNor.Request.DorvirenBestand.BestandComparer.CompareType.Declaratie_ID_MeldaVik_As_Long
+                        Return New ObjectModel.ObservableCollection(Of DorvirenBestand)(Me.dorvirenBestanden.OrderByDescending(Function(x) x.Declaratie_ID_MeldaVik_As_Long))
+                    Case SolveNor.Request.DorvirenBestand.BestandComparer.CompareType.Declaratie_ID_MeldaVik_As_String
+                        Return New ObjectModel.ObservableCollection(Of DorvirenBestand)(Me.dorvirenBestanden.OrderByDescending(Function(x) x.Declaratie_ID_MeldaVik_As_String))
                     Case Else
                         Return Me.dorvirenBestanden
                 End Select
