@@ -96,7 +96,7 @@ Partial Public Class MainWindow
                     BodyTekst = foundFileName
                 End If
 
-                Dim declID_TabDents_String As String = GetDeclaratie_ID_TabDents_As_String(foundFileName)
+                Dim declID_TabDents_String As String = GetDeclaratie_ID_MeldaVik_As_String(foundFileName)
                 ' Val reads only leading digits and gives 0 for an empty or non-numeric string.
                 ' For example, "123abc" becomes 123.
                 Dim declID_TabDents_Long As Int64 = CLng(Val(declID_TabDents_String))

@@ -108,7 +108,7 @@ Partial Public Class MainWindow
                         ' also compares against Declaratie_ID_Dorviren_As_String for this case.
                         strConversatieId = strFileNaam.Substring(0, 12)
                     End If
-                    strDeclID_TabDents_As_String = GetDeclaratie_ID_TabDents_As_String(strFileNaam)
+                    strDeclID_TabDents_As_String = GetDeclaratie_ID_MeldaVik_As_String(strFileNaam)
                     '##############2020.12.10 Voeg vanaf = 0 altijd toe  ####################
                     lDeclID_TabDents_As_Long = Val(strDeclID_TabDents_As_String)
                     '#######################################################################

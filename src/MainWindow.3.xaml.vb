@@ -363,7 +363,7 @@ Partial Public Class MainWindow
     Private Sub RibbonApplicationMenu_About_Click(sender As Object, e As RoutedEventArgs)
         ' A stored build number of zero is taken as not read yet, so the lookup runs only on the
         ' first About click that still finds zero.
-        If m_iCurrentVersionTabDents = 0 Then GetCurrentVersionTabDents()
+        If m_iCurrentVersionMeldaVik = 0 Then GetCurrentVersionMeldaVik()
         Dim versie As String = String.Empty
         If IsProduction = False Then
             versie = "TEST - Versie 3 - Build "
@@ -372,10 +372,10 @@ Partial Public Class MainWindow
         End If
         ' The lookup above can still leave zero, and then the text shows "Niet bepaald" instead of
         ' a build number.
-        If CurrentVersionTabDents() = 0 Then
+        If CurrentVersionMeldaVik() = 0 Then
             versie += $"Niet bepaald"
         Else
-            versie += CurrentVersionTabDents().ToString
+            versie += CurrentVersionMeldaVik().ToString
         End If
         versie = versie & String.Format(", subversie {0}", My.Application.Info.Version.ToString) & " [27-08-2026]"
         versie = versie & System.Environment.NewLine & " (geschikt G4 SHA2 certificaten, SQLServer 2014/2016/2019/2022 en Access 2000/2010)"

@@ -257,7 +257,7 @@ Partial Public Class MainWindow
                     Else
                         strBodyTekst = strSafeFileName
                     End If
-                    Dim strDeclaratieIdTabDents As String = GetDeclaratie_ID_TabDents_As_String(strSafeFileName)
+                    Dim strDeclaratieIdTabDents As String = GetDeclaratie_ID_MeldaVik_As_String(strSafeFileName)
                     Dim lDeclaratieIdTabDents As Long = CLng(Val(strDeclaratieIdTabDents))
                     ' Created on the first successful send and kept in the field, so the list
                     ' accumulates every claim sent while the window lives.
