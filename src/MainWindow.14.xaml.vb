@@ -61,6 +61,20 @@ Partial Public Class MainWindow
 
     End Function
 
+    ''' <summary>
+    ''' The open button of the website tab: opens the site and shows the refresh and close buttons
+    ''' that closing the site hid.
+    ''' </summary>
+    Private Async Sub Tab_WebSite_Group_WebSite_Button_WebSite_Click(ByVal sender As Object, ByVal e As RoutedEventArgs)
+        Try
+            Await RefreshWebsite()
+            cmdWebSite_Refresh.Visibility = Visibility.Visible
+            cmdWebSite_Close.Visibility = Visibility.Visible
+        Catch ex As Exception
+            MessageBox.Show("Tab_WebSite_Group_WebSite_Button_WebSite_Click fout" & System.Environment.NewLine & ex.Message, m_strAppTitle, MessageBoxButton.OK, MessageBoxImage.Information)
+        End Try
+    End Sub
+
     Private Async Sub cmdWebSite_Refresh_Click(ByVal sender As Object, ByVal e As RoutedEventArgs) Handles cmdWebSite_Refresh.Click
 
         Dim bCheckEDP As Boolean = False

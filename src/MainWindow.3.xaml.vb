@@ -76,8 +76,8 @@ Partial Public Class MainWindow
 
             'Note: Ribbon Tab cannot hold an image. Therefore the SmallImageSource holds an image for a ribbon group.
             With Tab_Start_Group_Home
-                .SmallImageSource = New BitmapImage(New Uri("Images/server_earth_64" & m_strSmallImageSource & ".png", UriKind.Relative))
-                .LargeImageSource = New BitmapImage(New Uri("Images/server_earth_64" & m_strLargeImageSource & ".png", UriKind.Relative))
+                .SmallImageSource = New BitmapImage(New Uri("Images/server_earth_" & m_strSmallImageSource & ".png", UriKind.Relative))
+                .LargeImageSource = New BitmapImage(New Uri("Images/server_earth_" & m_strLargeImageSource & ".png", UriKind.Relative))
             End With
             With Tab_Start_Group_Home_Button_Indienen
                 .SmallImageSource = New BitmapImage(New Uri("Images/server_mail_upload_" & m_strSmallImageSource & ".png", UriKind.Relative))
