@@ -148,16 +148,32 @@ Partial Public Class MainWindow
         Me.WindowState = WindowState.Normal
     End Sub
 
-    Private Sub MainWindow_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
+    ''' <summary>
+    ''' Brings back the saved settings, fills the table-format combos and the lists, and only then
+    ''' ends the loading state, so the handlers that wait for it start to act.
+    ''' </summary>
+    Private Async Sub MainWindow_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
         Try
             SetToolBarButtonsSize()
             ' Any failure in sizing the toolbar buttons is reported, and the window is still
             ' activated and focused in Finally. Failures there are ignored.
             WaitingProgressBar.IsIndeterminate = True
+
+            Dim iTableFormat As Integer = LeesInstellingen()
+            SetContentComboTableFormat()
+            If iTableFormat >= 0 AndAlso iTableFormat < cboTableFormat_Actueel.Items.Count Then
+                cboTableFormat_Actueel.SelectedIndex = iTableFormat
+                cboTableFormat_Archief.SelectedIndex = iTableFormat
+            End If
+
+            Await VulLijstTeVerzenden()
+            Await VulLijstVerzondenDeclaraties_Actueel()
+            Await VulLijstVerzondenDeclaraties_Archief()
         Catch ex As Exception
             ' Err.Description holds the message of the exception caught here.
             MsgBox("MainWindow_Loaded: " + Err.Description, vbQuestion + vbMsgBoxSetForeground, "TabDents")
         Finally
+            m_bIsLoading = False
             Try
                 Activate()
                 Focus()
@@ -165,6 +181,89 @@ Partial Public Class MainWindow
 
             End Try
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Reads back what MainWindow_Closed writes, under the same keys, and returns the saved table
+    ''' format (-1 when none). The bounds are applied here, after MainWindow_Initialized.
+    ''' </summary>
+    Private Function LeesInstellingen() As Integer
+        Try
+            Dim objRegistryKey_HKCU As RegistryKey = My.Computer.Registry.CurrentUser.CreateSubKey(m_strRegistryPath & "SolveNor")
+            With objRegistryKey_HKCU
+                If .GetValue("Width") IsNot Nothing Then
+                    Me.Left = CDbl(.GetValue("Left").ToString)
+                    Me.Top = CDbl(.GetValue("Top").ToString)
+                    Me.Width = CDbl(.GetValue("Width").ToString)
+                    Me.Height = CDbl(.GetValue("Height").ToString)
+                End If
+                If CBool(.GetValue("IsMaximized", False)) Then Me.WindowState = WindowState.Maximized
+
+                chkSendNotification_Results_Negative.IsChecked = CBool(.GetValue("SendNotification_Results_Negative", False))
+                chkSendNotification_Results_All.IsChecked = CBool(.GetValue("SendNotification_Results_All", False))
+                chkBrowserType.IsChecked = CBool(.GetValue("BrowserType", False))
+                chkDate.IsChecked = CBool(.GetValue("UseDate", False))
+
+                If CBool(.GetValue("Tab_Actueel_Sort_Descending_2025", False)) Then Tab_Actueel_Group_Sorteren_RibbonRadioButton_SortDescending.IsChecked = True
+                If CBool(.GetValue("Tab_Archief_Sort_Descending_2025", False)) Then Tab_Archief_Group_Sorteren_RibbonRadioButton_SortDescending.IsChecked = True
+                SortType_Actueel = If(Tab_Actueel_Group_Sorteren_RibbonRadioButton_SortDescending.IsChecked = True, Request.DorvirenBestand.BestandComparer.SortType.Descendens, Request.DorvirenBestand.BestandComparer.SortType.Ascendens)
+                SortType_Archief = If(Tab_Archief_Group_Sorteren_RibbonRadioButton_SortDescending.IsChecked = True, Request.DorvirenBestand.BestandComparer.SortType.Descendens, Request.DorvirenBestand.BestandComparer.SortType.Ascendens)
+
+                If CDbl(.GetValue("Splitter_Actueel_Vertical", 0).ToString) > 0 Then gridVerzondenDeclaraties_Actueel.ColumnDefinitions(2).Width = New GridLength(CDbl(.GetValue("Splitter_Actueel_Vertical").ToString))
+                If CDbl(.GetValue("Splitter_Archief_Vertical", 0).ToString) > 0 Then gridVerzondenDeclaraties_Archief.ColumnDefinitions(2).Width = New GridLength(CDbl(.GetValue("Splitter_Archief_Vertical").ToString))
+
+                ' Production and test each have their own value names, as MainWindow_Closed writes them.
+                Dim strTest As String = If(IsProduction, "", "Test")
+                txtURLIndienen.Text = .GetValue("URLIndienen" & strTest & "_2024", "").ToString
+                txtURLDownloaden.Text = .GetValue("URLDownloaden" & strTest & "_2024", "").ToString
+                If txtURLIndienen.Text = "" Then txtURLIndienen.Text = "Niet bepaald"
+                If txtURLDownloaden.Text = "" Then txtURLDownloaden.Text = "Niet bepaald"
+                txtEMailAddress.Text = .GetValue("EmailAddress" & strTest, "").ToString
+                txtReferal.Text = .GetValue("Referral" & strTest, "").ToString
+                txtTab_Actueel_Group_Selectie_Vanaf.Text = .GetValue("Tab_Actueel" & strTest & "_Vanaf_2025", "").ToString
+                txtTab_Archief_Group_Selectie_Vanaf.Text = .GetValue("Tab_Archief" & strTest & "_Vanaf_2025", "").ToString
+            End With
+
+            Return CInt(My.Computer.Registry.CurrentUser.CreateSubKey(m_strRegistryPath & "FormInvoiceInsurance").GetValue("TableFormat", -1))
+        Catch ex As Exception
+            MsgBox("LeesInstellingen: " + Err.Description, vbQuestion + vbMsgBoxSetForeground, "TabDents")
+            Return -1
+        End Try
+    End Function
+
+    ''' <summary>
+    ''' Shows the panel of the tab the ribbon changes to, hides the others and refreshes the lists of
+    ''' that tab. SelectionChanged also bubbles up from the combos in the ribbon; those are ignored.
+    ''' </summary>
+    Private Async Sub Ribbon_SelectionChanged(sender As Object, e As SelectionChangedEventArgs) Handles Ribbon.SelectionChanged
+        If Not IsInitialized OrElse e.OriginalSource IsNot Ribbon Then Return
+
+        GridIndienen.Visibility = If(Ribbon.SelectedIndex = 0, Visibility.Visible, Visibility.Hidden)
+        GridSplitterHorizontal.Visibility = GridIndienen.Visibility
+        GridDownloaden.Visibility = GridIndienen.Visibility
+        gridVerzondenDeclaraties_Actueel.Visibility = If(Ribbon.SelectedIndex = 1, Visibility.Visible, Visibility.Hidden)
+        gridVerzondenDeclaraties_Archief.Visibility = If(Ribbon.SelectedIndex = 2, Visibility.Visible, Visibility.Hidden)
+        gridWebSiteDorviren.Visibility = If(Ribbon.SelectedIndex = 3, Visibility.Visible, Visibility.Hidden)
+
+        ' While the window loads, MainWindow_Loaded fills the lists itself.
+        If m_bIsLoading Then Return
+        Select Case Ribbon.SelectedIndex
+            Case 0
+                Await VulLijstTeVerzenden()
+                SetEnabled_Tab_Start_Group_Home_Button_Download()
+            Case 1
+                If m_bListNeedsRepaint_Actueel Then
+                    Await VulLijstVerzondenDeclaraties_Actueel()
+                Else
+                    Dorviren_ControleerOpOntvangenRetourInformatie_Actueel()
+                End If
+            Case 2
+                If m_bListNeedsRepaint_Archief Then
+                    Await VulLijstVerzondenDeclaraties_Archief()
+                Else
+                    Dorviren_ControleerOpOntvangenRetourInformatie_Archief()
+                End If
+        End Select
     End Sub
 
     Private Sub MainWindow_Closed(sender As Object, e As EventArgs) Handles Me.Closed

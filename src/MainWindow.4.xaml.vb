@@ -173,6 +173,15 @@ Partial Public Class MainWindow
 
     End Sub
 
+    ''' <summary>
+    ''' The services read their addresses from URL_SolveNor_Indienen and _Downloaden, which follow the
+    ''' text boxes, whether the user types an address or it is restored or reset.
+    ''' </summary>
+    Private Sub TxtURL_TextChanged(sender As Object, e As TextChangedEventArgs) Handles txtURLIndienen.TextChanged, txtURLDownloaden.TextChanged
+        URL_SolveNor_Indienen = txtURLIndienen.Text.Trim
+        URL_SolveNor_Downloaden = txtURLDownloaden.Text.Trim
+    End Sub
+
     Private Sub CmdHelp_Click(ByVal sender As Object, ByVal e As System.Windows.RoutedEventArgs) Handles cmdHelp.Click
         If m_strPathHelpFile <> "" Then
             Dim processStart As System.Diagnostics.Process
