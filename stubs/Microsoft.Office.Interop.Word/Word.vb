@@ -7,11 +7,24 @@
 Namespace Microsoft.Office.Interop.Word
 
     ''' <summary>
-    ''' Table formats, as numbers; the window picks them by number (ConvertIndex2TabelFormat).
+    ''' The table formats the window offers, with the numbers ConvertIndex2TabelFormat casts to,
+    ''' named after the labels of the table-format combo.
     ''' </summary>
     Public Enum WdTableFormat
         wdTableFormatNone = 0
+        wdTableFormatSimple2 = 2
+        wdTableFormatSimple3 = 3
+        wdTableFormatClassic1 = 4
+        wdTableFormatClassic4 = 7
+        wdTableFormatColumns3 = 13
         wdTableFormatColumns5 = 15
+        wdTableFormatGrid1 = 16
+        wdTableFormatGrid3 = 18
+        wdTableFormatGrid8 = 23
+        wdTableFormatModern = 35
+        wdTableFormatElegant = 36
+        wdTableFormatProfessional = 37
+        wdTableFormatWeb1 = 40
     End Enum
 
     Public Enum WdPaperSize
