@@ -209,8 +209,10 @@ Partial Public Class MainWindow
                 SortType_Actueel = If(Tab_Actueel_Group_Sorteren_RibbonRadioButton_SortDescending.IsChecked = True, Request.DorvirenBestand.BestandComparer.SortType.Descendens, Request.DorvirenBestand.BestandComparer.SortType.Ascendens)
                 SortType_Archief = If(Tab_Archief_Group_Sorteren_RibbonRadioButton_SortDescending.IsChecked = True, Request.DorvirenBestand.BestandComparer.SortType.Descendens, Request.DorvirenBestand.BestandComparer.SortType.Ascendens)
 
-                If CDbl(.GetValue("Splitter_Actueel_Vertical", 0).ToString) > 0 Then gridVerzondenDeclaraties_Actueel.ColumnDefinitions(2).Width = New GridLength(CDbl(.GetValue("Splitter_Actueel_Vertical").ToString))
-                If CDbl(.GetValue("Splitter_Archief_Vertical", 0).ToString) > 0 Then gridVerzondenDeclaraties_Archief.ColumnDefinitions(2).Width = New GridLength(CDbl(.GetValue("Splitter_Archief_Vertical").ToString))
+                dbl_Grid_Actueel_Vertical = CDbl(.GetValue("Splitter_Actueel_Vertical", 0).ToString)
+                dbl_Grid_Archief_Vertical = CDbl(.GetValue("Splitter_Archief_Vertical", 0).ToString)
+                If dbl_Grid_Actueel_Vertical > 0 Then gridVerzondenDeclaraties_Actueel.ColumnDefinitions(2).Width = New GridLength(dbl_Grid_Actueel_Vertical)
+                If dbl_Grid_Archief_Vertical > 0 Then gridVerzondenDeclaraties_Archief.ColumnDefinitions(2).Width = New GridLength(dbl_Grid_Archief_Vertical)
 
                 ' Production and test each have their own value names, as MainWindow_Closed writes them.
                 Dim strTest As String = If(IsProduction, "", "Test")
