@@ -54,7 +54,7 @@ Public Class DorvirenBestandenTests
     End Sub
 
     <Fact>
-    Public Sub Sorteren_OnbekendeSortering_GeeftDezelfdeLijstTerug()
+    Public Sub Sorteren_OnbekendeSorteringOfLegeRegel_GeeftDezelfdeLijstTerug()
         Dim lijst = MaakLijst("2", "1")
         Dim bestanden As New DorvirenBestanden With {.dorvirenBestanden = lijst}
 
@@ -62,6 +62,9 @@ Public Class DorvirenBestandenTests
 
         Assert.Same(lijst, resultaat)
         Assert.Equal({"2", "1"}, Nummers(resultaat))
+
+        lijst.Add(Nothing)
+        Assert.Same(lijst, bestanden.ListItems_Sorteren(CompareType.Declaratie_Status_As_String, SortType.Ascendens))
     End Sub
 
     <Fact>
