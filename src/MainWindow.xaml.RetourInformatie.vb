@@ -85,16 +85,17 @@ Partial Public Class MainWindow
                 Next
                 For Each strRecord As String In File.ReadAllLines(strFileName, System.Text.Encoding.Default)
                     If strRecord.Trim = "" Then Continue For
+                    Dim strKenmerk As String = Mid(strRecord, 1, 2)
                     Dim row As DataRow = dt.NewRow
-                    row(0) = Mid(strRecord, 1, 2)
+                    row(0) = strKenmerk
                     ' The three return codes close every record.
                     If strRecord.Length >= 14 Then
                         For i As Integer = 1 To 3
                             row(i) = strRecord.Substring(strRecord.Length - 16 + 4 * i, 4).Trim
                         Next
                     End If
-                    If m_dicRetourRecordIndeling.ContainsKey(Mid(strRecord, 1, 2)) Then
-                        For Each veld As Integer() In m_dicRetourRecordIndeling(Mid(strRecord, 1, 2))
+                    If m_dicRetourRecordIndeling.ContainsKey(strKenmerk) Then
+                        For Each veld As Integer() In m_dicRetourRecordIndeling(strKenmerk)
                             row(veld(0)) = Mid(strRecord, veld(1), veld(2)).Trim
                         Next
                     End If
