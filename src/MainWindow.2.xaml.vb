@@ -154,6 +154,7 @@ Partial Public Class MainWindow
     ''' </summary>
     Private Async Sub MainWindow_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
         Try
+            m_strPathHelpFile = $"{ Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData) }\TabDents\Database Test\TabDentsDocuments\TabDents - SolveNor.pdf"
             SetToolBarButtonsSize()
             ' Any failure in sizing the toolbar buttons is reported, and the window is still
             ' activated and focused in Finally. Failures there are ignored.

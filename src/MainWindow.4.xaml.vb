@@ -350,8 +350,8 @@ Partial Public Class MainWindow
             For i As Integer = 0 To lstIndienen.Items.Count - 1
                 Dim strItem As Object = lstIndienen.Items(i)
 
-                ' Items whose container has not been generated (for example, out of view under
-                ' virtualization) return Nothing and are skipped.
+                ' Items whose container has not been generated return Nothing and are skipped;
+                ' lstIndienen does not virtualize, so every row has one.
                 o = lstIndienen.ItemContainerGenerator.ContainerFromItem(strItem)
 
                 If TypeOf o Is System.Windows.Controls.ListBoxItem Then

@@ -263,7 +263,7 @@ Partial Public Class MainWindow
                     .SelectedValuePath = "TableFormat"
                     ' This selects the row whose TableFormat equals m_objTableFormat. If no row
                     ' matches, the combo shows no selection.
-                    .SelectedValue = m_objTableFormat
+                    .SelectedValue = CInt(m_objTableFormat)
                     .Width = 100
                 End With
                 With cboTableFormat_Archief
@@ -271,7 +271,7 @@ Partial Public Class MainWindow
                     .DataContext = doc
                     .DisplayMemberPath = "Description"
                     .SelectedValuePath = "TableFormat"
-                    .SelectedValue = m_objTableFormat
+                    .SelectedValue = CInt(m_objTableFormat)
                     .Width = 100
                 End With
             End If
