@@ -259,10 +259,11 @@ Partial Public Class MainWindow
 
                                         ' Val reads the leading number and gives 0 for text that
                                         ' does not start with digits. "004711" becomes 4711, and
-                                        ' the string built from it on the next line is "4711".
+                                        ' the string built from it on the next line is
+                                        ' "000000004711", as the claim rows carry it.
                                         nFileSizeDeclaratie = Val(sIDMeldaVik_As_String)
 
-                                        sID_Dorviren_As_String = nFileSizeDeclaratie.ToString
+                                        sID_Dorviren_As_String = Format(nFileSizeDeclaratie, "000000000000")
 
                                         If bericht.Referentiegegevens.ConversatieId IsNot Nothing AndAlso bericht.Referentiegegevens.ConversatieId <> "" Then
                                             sConversatieId_Downloaden = bericht.Referentiegegevens.ConversatieId
@@ -440,12 +441,12 @@ Partial Public Class MainWindow
                                                     If bestandZip.FullName.EndsWith(".pdf", StringComparison.OrdinalIgnoreCase) Then
 
                                                         Directory.CreateDirectory(m_strCurrentPath & "Ontvangen\PDF")
-                                                        ' PDF names are prefixed with the current
-                                                        ' conversation id, so returns for different claims
+                                                        ' PDF names are prefixed with the padded id and the
+                                                        ' current conversation id, so returns for different claims
                                                         ' that carry the same entry name do not overwrite
                                                         ' each other. The same id still overwrites, because
                                                         ' of the True flag.
-                                                        Dim filePath As String = System.IO.Path.Combine(m_strCurrentPath & "Ontvangen\PDF\", sConversatieId_Downloaden & " - " & bestandZip.FullName)
+                                                        Dim filePath As String = System.IO.Path.Combine(m_strCurrentPath & "Ontvangen\PDF\", Format(nFileSizeDeclaratie, "000000000000") & " - " & sConversatieId_Downloaden & " - " & bestandZip.FullName)
                                                         If Not IsPathInsideFolder(m_strCurrentPath & "Ontvangen\PDF\", filePath) Then
                                                             Continue For
                                                         End If
@@ -472,7 +473,7 @@ Partial Public Class MainWindow
                                                         ' kept under Ontvangen\Overig with the same naming
                                                         ' and confirmation as PDFs.
                                                         Directory.CreateDirectory(m_strCurrentPath & "Ontvangen\Overig")
-                                                        Dim filePathOverig As String = System.IO.Path.Combine(m_strCurrentPath & "Ontvangen\Overig\", sConversatieId_Downloaden & " - " & bestandZip.FullName)
+                                                        Dim filePathOverig As String = System.IO.Path.Combine(m_strCurrentPath & "Ontvangen\Overig\", Format(nFileSizeDeclaratie, "000000000000") & " - " & sConversatieId_Downloaden & " - " & bestandZip.FullName)
                                                         If Not IsPathInsideFolder(m_strCurrentPath & "Ontvangen\Overig\", filePathOverig) Then
                                                             Continue For
                                                         End If
@@ -674,7 +675,7 @@ Partial Public Class MainWindow
                                                             sIDMeldaVik_As_String = GetDeclaratie_ID_MeldaVik_As_String(sFilename_Nieuw)
                                                             nFileSizeDeclaratie = Val(sIDMeldaVik_As_String)
 
-                                                            sID_Dorviren_As_String = nFileSizeDeclaratie.ToString
+                                                            sID_Dorviren_As_String = Format(nFileSizeDeclaratie, "000000000000")
 
                                                             If bericht.Referentiegegevens.ConversatieId IsNot Nothing AndAlso bericht.Referentiegegevens.ConversatieId <> "" Then
                                                                 sConversatieId_Downloaden = bericht.Referentiegegevens.ConversatieId

@@ -56,7 +56,7 @@ Partial Public Class MainWindow
       End If
 
       For Each fi As FileInfo In afi
-        Me.lblStatusBarAccesstext.Content = "Inlezen " & lAantalBestanden.ToString & "/" & lAantalBestanden.ToString & " " & fi.ToString
+        Me.lblStatusBarAccesstext.Content = "Inlezen " & lAantalBestanden.ToString & "/" & afi.Length.ToString & " " & fi.ToString
         lAantalBestanden += 1
 
         'INFORMATIE UIT BESTANDSNAAM HALEN

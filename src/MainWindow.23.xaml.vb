@@ -49,7 +49,7 @@ Partial Public Class MainWindow
             Dim msgResult = MessageBox.Show(strMsg, m_strAppTitle, MessageBoxButton.YesNo, MessageBoxImage.Question, MessageBoxResult.No)
             ' Exit Try also skips the final visibility update at the end of the method.
             If msgResult <> MessageBoxResult.Yes Then Exit Try
-            For Each itm In lstVerzondenDeclaraties_Actueel.SelectedItems
+            For Each itm In lstVerzondenDeclaraties_Actueel.SelectedItems.Cast(Of Object).ToList
                 Dim itmNew As SolveNor.Request.DorvirenBestand = Nothing
                 itmNew = itm
                 Dim strTemp As String = itmNew.Declaratie_FileName

@@ -13,7 +13,7 @@ Partial Public Class MainWindow
     Private Shared ReadOnly m_arrRetourKolommen As String() = {
         "Recordtype", "Retourcode 1", "Retourcode 2", "Retourcode 3",
         "Factuurnummer", "Zorgverlenerscode", "Praktijkcode", "Begindatum declaratieperiode", "Einddatum declaratieperiode",
-        "Identificatie detailrecord", "Burgerservicenummer", "UZOVI-nummer", "Verzekerdennummer", "Naam / omschrijving",
+        "Identificatie detailrecord", "Burgerservicenummer", "UZOVI-nummer", "Verzekerdennummer", "Naam of omschrijving",
         "Datum prestatie", "Prestatiecodelijst", "Prestatiecode", "Aantal", "Element",
         "Tarief", "Berekend bedrag", "Declaratiebedrag", "BTW", "Toegekend bedrag",
         "Aantal verzekerdenrecords", "Aantal prestatierecords", "Aantal commentaarrecords", "Totaal ingediend bedrag", "Totaal toegekend bedrag",
@@ -22,7 +22,8 @@ Partial Public Class MainWindow
     ''' <summary>
     ''' Where each record kind of a return file keeps its fields: per field the column, the
     ''' 1-based start position and the length. Every record ends with its three return codes of four
-    ''' characters each.
+    ''' characters each. The text of a 98 record stands in column 14, not 13: NaarWord writes column
+    ''' 13 only for 02 and 04 rows, and keeps column 14 in the merged cell of a 98 row.
     ''' </summary>
     Private Shared ReadOnly m_dicRetourRecordIndeling As New Dictionary(Of String, Integer()()) From {
         {"01", {New Integer() {4, 81, 12}, New Integer() {5, 39, 8}, New Integer() {6, 47, 8}, New Integer() {7, 65, 8}, New Integer() {8, 73, 8}, New Integer() {29, 93, 8}}},
@@ -30,11 +31,12 @@ Partial Public Class MainWindow
         {"04", {New Integer() {9, 3, 12}, New Integer() {10, 15, 9}, New Integer() {11, 24, 4}, New Integer() {12, 28, 15}, New Integer() {13, 43, 20},
                 New Integer() {14, 63, 8}, New Integer() {15, 71, 3}, New Integer() {16, 74, 6}, New Integer() {17, 80, 4}, New Integer() {18, 84, 3},
                 New Integer() {19, 87, 8}, New Integer() {20, 95, 8}, New Integer() {21, 103, 8}, New Integer() {22, 111, 4}, New Integer() {23, 115, 8}}},
-        {"98", {New Integer() {9, 3, 12}, New Integer() {13, 19, 140}}},
+        {"98", {New Integer() {9, 3, 12}, New Integer() {14, 19, 140}}},
         {"99", {New Integer() {24, 3, 6}, New Integer() {25, 15, 7}, New Integer() {26, 22, 6}, New Integer() {27, 35, 11}, New Integer() {28, 47, 11}}}}
 
     ''' <summary>
-    ''' Moves a downloaded answer (.txt or .xml) into the working folder as a .ret file named
+    ''' Moves a downloaded answer (.txt or .xml) into the working folder (into Archief\ when the sent
+    ''' claim lies there and not in Verzonden\) as a .ret file named
     ''' "&lt;id&gt; - &lt;status&gt; - &lt;answer&gt; - &lt;Dorviren part of the sent claim's name&gt;.ret", where the lists
     ''' and the return-information view find it by the Dorviren id ("*&lt;id&gt;*.ret"). On return
     ''' strFileName_Verzonden holds the name of the .ret file, and strFileName_Rename the answer's
@@ -47,12 +49,14 @@ Partial Public Class MainWindow
             Dim iPos As Integer = InStr(strVerzonden, "Dorviren")
             Dim strNieuweNaam As String = String.Join(" - ", New String() {strDeclaratieID, strStatus, Path.GetFileNameWithoutExtension(strFileName), If(iPos > 0, strVerzonden.Substring(iPos - 1), "")}.Where(Function(s) Not String.IsNullOrWhiteSpace(s)))
             strNieuweNaam = FilteredFileName(strNieuweNaam) & ".ret"
+            ' The .ret of a claim that lies in the archive goes with it, as NaarArchief does.
+            Dim strMap As String = If(Not File.Exists(m_strCurrentPath & "Verzonden\" & strFileName_Verzonden) AndAlso File.Exists(m_strCurrentPath & "Archief\" & strFileName_Verzonden), m_strCurrentPath & "Archief\", m_strCurrentPath)
 
-            If Dir(m_strCurrentPath & strNieuweNaam) <> "" Then File.Delete(m_strCurrentPath & strNieuweNaam)
-            File.Move(strFileName, m_strCurrentPath & strNieuweNaam)
+            If Dir(strMap & strNieuweNaam) <> "" Then File.Delete(strMap & strNieuweNaam)
+            File.Move(strFileName, strMap & strNieuweNaam)
 
             strFileName_Verzonden = strNieuweNaam
-            strFileName_Rename = If(File.ReadLines(m_strCurrentPath & strNieuweNaam).FirstOrDefault(Function(r) InStr(r, "Dorviren") > 0), strNieuweNaam).Trim
+            strFileName_Rename = If(File.ReadLines(strMap & strNieuweNaam).FirstOrDefault(Function(r) InStr(r, "Dorviren") > 0), strNieuweNaam).Trim
             Return True
         Catch ex As Exception
             Return False
