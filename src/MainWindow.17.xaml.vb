@@ -168,6 +168,7 @@ Partial Public Class MainWindow
                             ' zoek in archief folder
                             Directory.CreateDirectory(Me.m_strCurrentPath & "Archief")
                             strDorviren_FileName = Dir(Me.m_strCurrentPath & "Archief\" & Format(declaratie.DeclaratieId, "000000000000") & "*", FileAttribute.Normal)
+                            strDorviren_OriginalFileName = strDorviren_FileName
                             bFound = (InStr(strDorviren_FileName, "Dorviren") > 0)
                             If bFound Then
                                 strDorviren_FileName = Mid(strDorviren_FileName, InStr(strDorviren_FileName, "Dorviren")).Trim
@@ -295,10 +296,9 @@ Partial Public Class MainWindow
                                         requestArgsPdf.PdfId = Pdf.PdfId
 
                                         ' From here strBodyTekst holds the unpadded claim id. For
-                                        ' DeclaratieId 1234, paths built with
-                                        ' Format(Val(strBodyTekst), "000000000000") start with
-                                        ' "000000001234", but the PDF and Overig paths that use
-                                        ' strBodyTekst directly start with "1234".
+                                        ' DeclaratieId 1234, the ZIP, PDF and Overig paths are built
+                                        ' with Format(Val(strBodyTekst), "000000000000") and start
+                                        ' with "000000001234".
                                         strBodyTekst = declaratie.DeclaratieId.ToString
 
                                         If Me.IsProduction Then
@@ -343,7 +343,7 @@ Partial Public Class MainWindow
                                                                         Pdf.PdfId.ToString & " - " &
                                                                         strPdfBestandsnaam
 
-                                                If InStr(strFullName.ToLower, "zip") <> 0 Then
+                                                If InStr(strPdfBestandsnaam.ToLower, "zip") <> 0 Then
                                                     ' This writes only when the file is absent. A file
                                                     ' left from an earlier run is reused as it stands.
                                                     If Dir(strFullName) = "" Then
@@ -447,12 +447,12 @@ Partial Public Class MainWindow
                                                         MessageBox.Show("Dorviren_EDPService_Download 3 fout: " & ex.Message, Me.m_strAppTitle, MessageBoxButton.OK, MessageBoxImage.Information)
                                                     End Try
 
-                                                ElseIf InStr(strFullName.ToLower, "pdf") <> 0 Then
-                                                    FileIO.FileSystem.WriteAllBytes(Me.m_strCurrentPath & "Ontvangen\PDF\" & strBodyTekst & " - " & Pdf.PdfId.ToString & " - " & strPdfBestandsnaam, resultpdf.PdfRetourbestand.Bestand.Data, False)
+                                                ElseIf InStr(strPdfBestandsnaam.ToLower, "pdf") <> 0 Then
+                                                    FileIO.FileSystem.WriteAllBytes(Me.m_strCurrentPath & "Ontvangen\PDF\" & Format(Val(strBodyTekst), "000000000000") & " - " & Pdf.PdfId.ToString & " - " & strPdfBestandsnaam, resultpdf.PdfRetourbestand.Bestand.Data, False)
 
                                                 Else
                                                     Directory.CreateDirectory(Me.m_strCurrentPath & "Ontvangen\Overig")
-                                                    FileIO.FileSystem.WriteAllBytes(Me.m_strCurrentPath & "Ontvangen\Overig\" & strBodyTekst & " - " & Pdf.PdfId.ToString & " - " & strPdfBestandsnaam, resultpdf.PdfRetourbestand.Bestand.Data, False)
+                                                    FileIO.FileSystem.WriteAllBytes(Me.m_strCurrentPath & "Ontvangen\Overig\" & Format(Val(strBodyTekst), "000000000000") & " - " & Pdf.PdfId.ToString & " - " & strPdfBestandsnaam, resultpdf.PdfRetourbestand.Bestand.Data, False)
                                                 End If
                                                 ' After each accepted PDF the download list is shown
                                                 ' and both return-information text boxes are
@@ -594,6 +594,7 @@ Partial Public Class MainWindow
                                                                     ' zoek in archief folder
                                                                     Directory.CreateDirectory(Me.m_strCurrentPath & "Archief")
                                                                     strDorviren_FileName = Dir(Me.m_strCurrentPath & "Archief\" & Format(declaratie.DeclaratieId, "000000000000") & "*", FileAttribute.Normal)
+                                                                    strDorviren_OriginalFileName = strDorviren_FileName
                                                                     bFound = (InStr(strDorviren_FileName, "Dorviren") > 0)
                                                                     If bFound Then
                                                                         strDorviren_FileName = Mid(strDorviren_FileName, InStr(strDorviren_FileName, "Dorviren")).Trim

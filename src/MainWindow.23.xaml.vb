@@ -118,7 +118,7 @@ Partial Public Class MainWindow
                                 Next
                                 If Not Fnd_Archief Then Dorviren_Bestanden_Archief.Add(SPvResultaat.FirstOrDefault)
 
-                                Dim SPvResultaat2 As IEnumerable(Of Request.DorvirenBestand) = From itm_Dorviren In Dorviren_Bestanden_StatusDorviren_Actueel Where itm_Dorviren Is itmNew
+                                Dim SPvResultaat2 As IEnumerable(Of Request.DorvirenBestand) = From itm_Dorviren In Dorviren_Bestanden_StatusDorviren_Actueel Where itm_Dorviren.Declaratie_ID_As_String = itmNew.Declaratie_ID_As_String
                                 Fnd_Archief = False
                                 If Dorviren_Bestanden_StatusDorviren_Archief Is Nothing Then Dorviren_Bestanden_StatusDorviren_Archief = New ObservableCollection(Of Request.DorvirenBestand)
                                 ' The query is deferred and re-evaluated on every FirstOrDefault.
