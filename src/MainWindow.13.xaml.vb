@@ -38,7 +38,8 @@ Partial Public Class MainWindow
             Await Task.Delay(2000)
             Me.textblockInzicht_ConnectionStatus.Text = ""
         Catch ex As Exception
-            'Do nothing
+            ' The copy failed, so the text above must not claim that it succeeded.
+            Me.textblockInzicht_ConnectionStatus.Text = "Het klembord is NIET voorzien van het Dorviren ID"
         End Try
 
     End Sub

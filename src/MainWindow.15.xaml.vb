@@ -64,17 +64,17 @@ Partial Public Class MainWindow
             If Await Dorviren_EDPService_OpvragenTeVerwerkenRetourInformatie_Nieuw_Async(Nothing) = True Then
                 If txtURLIndienen.Text = "Niet bepaald" Or txtURLDownloaden.Text = "Niet bepaald" Then
                     MessageBox.Show("De instellingen zijn nog niet bepaald. Klik op 'Instellingen' en op 'Standaard' om de webservices te benoemen.", Me.m_strAppTitle, MessageBoxButton.OK, MessageBoxImage.Asterisk, MessageBoxResult.Cancel)
+                Else
+                    blnSucceed = True
                 End If
-            Else
-                blnSucceed = True
             End If
 
             If Await Dorviren_EDPService_OpvragenTeVerwerkenRetourInformatie_Oud_Async() = True Then
                 If txtURLIndienen.Text = "Niet bepaald" Or txtURLDownloaden.Text = "Niet bepaald" Then
                     MessageBox.Show("De instellingen zijn nog niet bepaald. Klik op 'Instellingen' en op 'Standaard' om de webservices te benoemen.", Me.m_strAppTitle, MessageBoxButton.OK, MessageBoxImage.Asterisk, MessageBoxResult.Cancel)
+                Else
+                    blnSucceed = True
                 End If
-            Else
-                blnSucceed = True
             End If
 
             ' These notices are hidden only on the tab 0 path.
@@ -84,17 +84,17 @@ Partial Public Class MainWindow
             If Await Dorviren_EDPService_OpvragenTeVerwerkenRetourInformatie_Nieuw_Async(Nothing) = True Then
                 If txtURLIndienen.Text = "Niet bepaald" Or txtURLDownloaden.Text = "Niet bepaald" Then
                     MessageBox.Show("De instellingen zijn nog niet bepaald. Klik op 'Instellingen' en op 'Standaard' om de webservices te benoemen.", Me.m_strAppTitle, MessageBoxButton.OK, MessageBoxImage.Asterisk, MessageBoxResult.Cancel)
+                Else
+                    blnSucceed = True
                 End If
-            Else
-                blnSucceed = True
             End If
 
             If Await Dorviren_EDPService_OpvragenTeVerwerkenRetourInformatie_Oud_Async() = True Then
                 If txtURLIndienen.Text = "Niet bepaald" Or txtURLDownloaden.Text = "Niet bepaald" Then
                     MessageBox.Show("De instellingen zijn nog niet bepaald. Klik op 'Instellingen' en op 'Standaard' om de webservices te benoemen.", Me.m_strAppTitle, MessageBoxButton.OK, MessageBoxImage.Asterisk, MessageBoxResult.Cancel)
+                Else
+                    blnSucceed = True
                 End If
-            Else
-                blnSucceed = True
             End If
         End If
 

@@ -103,7 +103,7 @@ Partial Public Class MainWindow
             ' as nothing being available.
             Dim berichten = Me.TryOphalenLijstBerichten(request, objCertificaat, Me.URL_SolveNor_Downloaden)
 
-            sMessage &= CStr(If(Me.lblStatusBarAccesstext.Content, ""))
+            sMessage = CStr(If(Me.lblStatusBarAccesstext.Content, ""))
             sMessage &= " bericht ontvangen..."
             Me.lblStatusBarAccesstext.Content = sMessage
 
@@ -375,18 +375,26 @@ Partial Public Class MainWindow
                                                 ' every message without one shares that single file.
                                                 If Dir(sPathFile_ZIP) = "" Then
                                                     Dim downladFile As FileStream = New FileStream(sPathFile_ZIP, FileMode.Create, FileAccess.Write)
-                                                    Dim buffer As Byte() = New Byte(2047) {}
-                                                    Dim bytesRead As Integer
-                                                    Do
-                                                        ' The data is copied in 2 KB blocks until Read
-                                                        ' returns 0. The final Write with 0 bytes changes
-                                                        ' nothing.
-                                                        bytesRead = responseStream.Read(buffer, 0, buffer.Length)
-                                                        downladFile.Write(buffer, 0, bytesRead)
-                                                    Loop While bytesRead <> 0
-                                                    responseStream.Close()
-                                                    downladFile.Flush()
-                                                    downladFile.Close()
+                                                    Try
+                                                        Dim buffer As Byte() = New Byte(2047) {}
+                                                        Dim bytesRead As Integer
+                                                        Do
+                                                            ' The data is copied in 2 KB blocks until Read
+                                                            ' returns 0. The final Write with 0 bytes changes
+                                                            ' nothing.
+                                                            bytesRead = responseStream.Read(buffer, 0, buffer.Length)
+                                                            downladFile.Write(buffer, 0, bytesRead)
+                                                        Loop While bytesRead <> 0
+                                                        responseStream.Close()
+                                                        downladFile.Flush()
+                                                        downladFile.Close()
+                                                    Catch
+                                                        ' A broken download is closed and removed, so a later
+                                                        ' run downloads it again instead of reusing it.
+                                                        downladFile.Close()
+                                                        File.Delete(sPathFile_ZIP)
+                                                        Throw
+                                                    End Try
                                                     downladFile = Nothing
                                                 End If
                                                 responseStream.Close()
@@ -525,10 +533,10 @@ Partial Public Class MainWindow
 
                                                     Dim objDorvirenBestand_Retour As SolveNor.Request.DorvirenBestand = Nothing
 
-                                                    ' A non-empty name means a sent claim file was
-                                                    ' matched earlier. Its entry supplies the ids copied
-                                                    ' into the return entry.
-                                                    If sFileName <> "" Then
+                                                    ' An entry means a sent claim file with "Dorviren" in
+                                                    ' its name was matched earlier. It supplies the ids
+                                                    ' copied into the return entry.
+                                                    If objDorvirenBestand IsNot Nothing Then
                                                         bBevat_Voorloper = (InStr(strRFC822MessageText, "Dorviren") > 0)
                                                         If bBevat_Voorloper = True Then
                                                             ' Mid is 1-based, so this keeps the text from
@@ -639,8 +647,8 @@ Partial Public Class MainWindow
                                                             End If
                                                         End If
                                                     Else
-                                                        ' Without a matched sent file, the renamed file name
-                                                        ' becomes the source of the ids instead.
+                                                        ' Without a matched Dorviren claim file, the renamed
+                                                        ' file name becomes the source of the ids instead.
                                                         sFileName = strFileName_Rename
 
                                                         bBevat_Voorloper = (InStr(sFileName, "Dorviren") > 0)
@@ -737,10 +745,10 @@ Partial Public Class MainWindow
                                                                 End If
                                                             Next
                                                             If bFound = False Then
-                                                                If Me.Dorviren_Bestanden_StatusDorviren_Archief Is Nothing Then
-                                                                    Me.Dorviren_Bestanden_StatusDorviren_Archief = New System.Collections.ObjectModel.ObservableCollection(Of SolveNor.Request.DorvirenBestand)
+                                                                If Me.Dorviren_Bestanden_StatusDorviren_Actueel Is Nothing Then
+                                                                    Me.Dorviren_Bestanden_StatusDorviren_Actueel = New System.Collections.ObjectModel.ObservableCollection(Of SolveNor.Request.DorvirenBestand)
                                                                 End If
-                                                                For Each objItem As SolveNor.Request.DorvirenBestand In Me.Dorviren_Bestanden_StatusDorviren_Archief
+                                                                For Each objItem As SolveNor.Request.DorvirenBestand In Me.Dorviren_Bestanden_StatusDorviren_Actueel
                                                                     If objItem.Declaratie_ConversatieId = sConversatieId_Downloaden And sConversatieId_Downloaden <> "" Then
                                                                         bFound = True
                                                                         objDorvirenBestand_Retour.Declaratie_FontStyle_Foreground = objItem.Declaratie_FontStyle_Foreground

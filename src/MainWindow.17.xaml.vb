@@ -102,8 +102,6 @@ Partial Public Class MainWindow
 
             strStatus += " antwoord is binnen..."
             Me.lblStatusBarAccesstext.Content = strStatus
-            strStatus += " antwoord is binnen..."
-            Me.lblStatusBarAccesstext.Content = strStatus
 
             Dim lngTotaal_Aantal_Declaraties As Long = 0
             Dim dblProgress_Denominator As Double
@@ -414,18 +412,10 @@ Partial Public Class MainWindow
                                                                 ' loop goes on with the next entry.
                                                                 Try
 
-                                                                    Using reader As New StreamReader(objZipInputStream)
-
-                                                                        ' write the contents to the output stream   
-                                                                        Dim objStreamWriter As New StreamWriter(writer)
-
-                                                                        ' write the contents to the output stream  
-                                                                        objStreamWriter.WriteLine(reader.ReadToEnd)
-                                                                        objStreamWriter.Flush()
-
-                                                                        writer.Close()
-                                                                        objZipInputStream.Close()
-                                                                    End Using
+                                                                    ' copy the entry's bytes unchanged to the output stream
+                                                                    objZipInputStream.CopyTo(writer)
+                                                                    writer.Close()
+                                                                    objZipInputStream.Close()
 
                                                                     Dim strFileName_Rename As String = ""
                                                                     ' On this PDF path
@@ -439,6 +429,7 @@ Partial Public Class MainWindow
                                                                     MessageBox.Show("Dorviren_EDPService_Download 2 fout: " & ex.Message, Me.m_strAppTitle, MessageBoxButton.OK, MessageBoxImage.Information)
                                                                 End Try
                                                             Next
+                                                            objZip.Close()
                                                             objZip = Nothing
 
                                                         End If
@@ -544,18 +535,10 @@ Partial Public Class MainWindow
                                                     Dim writer As New FileStream(fileName, FileMode.Create)
                                                     Try
 
-                                                        Using reader As New StreamReader(objZipInputStream)
-
-                                                            ' write the contents to the output stream   
-                                                            Dim objStreamWriter As New StreamWriter(writer)
-
-                                                            ' write the contents to the output stream  
-                                                            objStreamWriter.WriteLine(reader.ReadToEnd)
-                                                            objStreamWriter.Flush()
-
-                                                            writer.Close()
-                                                            objZipInputStream.Close()
-                                                        End Using
+                                                        ' copy the entry's bytes unchanged to the output stream
+                                                        objZipInputStream.CopyTo(writer)
+                                                        writer.Close()
+                                                        objZipInputStream.Close()
 
                                                         ' The status must be set before Dorviren_RenameFile,
                                                         ' which receives it.
@@ -731,6 +714,7 @@ Partial Public Class MainWindow
                                                         MessageBox.Show("Dorviren_EDPService_OpvragenTeVerwerkenRetourInformatie_Oud 2 fout: " & ex.Message, Me.m_strAppTitle, MessageBoxButton.OK, MessageBoxImage.Information)
                                                     End Try
                                                 Next
+                                                objZip.Close()
                                                 objZip = Nothing
                                             Catch ex As Exception
                                                 MessageBox.Show("Dorviren_EDPService_OpvragenTeVerwerkenRetourInformatie_Oud 3 fout: " & ex.Message, Me.m_strAppTitle, MessageBoxButton.OK, MessageBoxImage.Information)

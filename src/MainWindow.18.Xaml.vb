@@ -202,10 +202,9 @@ Partial Public Class MainWindow
                 ' format.
                 If InStr(dorvirenBestand.Declaratie_FileName, "Dorviren") > 16 Then
                     Dim conversatieID As String = ""
-                    ' This takes 36 characters from zero-based index 15. A name shorter than 51
-                    ' characters throws here, and the outer Catch then stops the loop for every
-                    ' remaining selected file.
-                    Dim declaratieID_String As String = dorvirenBestand.Declaratie_FileName.Substring(15, 36)
+                    ' This takes up to 36 characters from position 16. Mid does not throw on a
+                    ' shorter name.
+                    Dim declaratieID_String As String = Mid(dorvirenBestand.Declaratie_FileName, 16, 36)
 
                     bestandName = dorvirenBestand.Declaratie_FileName
                     messageStatus = "Raadplegen declaratiestatus... bestand " & bestandName
@@ -278,7 +277,7 @@ Partial Public Class MainWindow
                 ' query and the old format.
                 If InStr(dorvirenBestand.Declaratie_FileName, "Dorviren") > 16 Then
                     Dim conversatieID As String = ""
-                    Dim declaratieID_String As String = dorvirenBestand.Declaratie_FileName.Substring(15, 36)
+                    Dim declaratieID_String As String = Mid(dorvirenBestand.Declaratie_FileName, 16, 36)
 
                     bestandName = dorvirenBestand.Declaratie_FileName
                     messageStatus = "Raadplegen declaratiestatus... bestand " & bestandName

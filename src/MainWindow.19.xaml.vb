@@ -49,10 +49,13 @@ Partial Public Class MainWindow
       Dim lDeclaratieIDMeldaVikVanaf As Long = Val(Me.txtTab_Actueel_Group_Selectie_Vanaf.Text)
       If lDeclaratieIDMeldaVikVanaf < 0 Then lDeclaratieIDMeldaVikVanaf = 0
 
-      ' The collection is kept between calls, not cleared. Earlier entries are matched below so
-      ' they are not added again, and entries filtered out by "vanaf" are removed.
+      ' The collection is emptied before each fill, so files that are gone or no longer match the
+      ' filter drop out. Entries added earlier in this fill are matched below so they are not
+      ' added again.
       If Me.Dorviren_Bestanden_Actueel Is Nothing Then
         Me.Dorviren_Bestanden_Actueel = New ObservableCollection(Of Request.DorvirenBestand)
+      Else
+        Me.Dorviren_Bestanden_Actueel.Clear()
       End If
 
       For Each fi As FileInfo In afi
@@ -73,9 +76,9 @@ Partial Public Class MainWindow
 
           strDeclaratieID_Dorviren = strFileName.Substring(0, 12) 'Dorviren declaratie ID (=Unieke dorviren patient)
           If lDorvirenPos > 16 Then 'BIJ CANCEL BEVINDT ZICH TUSSEN DORVIREN-ID EN CONVERSATIE-ID EEN MINTEKEN
-            ' The name needs at least 51 characters here. A shorter name makes Substring throw,
-            ' and the Catch then ends the whole fill.
-            strConversatieID = strFileName.Substring(15, 36) 'Tussen -uid- en -pdf of .zip of
+            ' Up to 36 characters from position 16. Mid does not throw on a name shorter than 51
+            ' characters, so such a file does not end the whole fill.
+            strConversatieID = Mid(strFileName, 16, 36) 'Tussen -uid- en -pdf of .zip of
           Else
             ' When "Dorviren" sits at exactly position 16, the conversation ID is the same as the
             ' Dorviren ID.

@@ -70,7 +70,9 @@ Partial Public Class MainWindow
             If lDeclaratie_ID_TabDents_As_Long_Vanaf < 0 Then lDeclaratie_ID_TabDents_As_Long_Vanaf = 0
 
             ' Controleer beschikbaarheid van collection. 2020.03.03 pas nodig voor source: versturen.fct
-            If Dorviren_Bestanden_Archief Is Nothing Then Dorviren_Bestanden_Archief = New ObservableCollection(Of SolveNor.Request.DorvirenBestand)
+            ' The collection is emptied before each fill, so files that are gone or no longer match
+            ' the filter drop out.
+            If Dorviren_Bestanden_Archief Is Nothing Then Dorviren_Bestanden_Archief = New ObservableCollection(Of SolveNor.Request.DorvirenBestand) Else Dorviren_Bestanden_Archief.Clear()
 
             For Each file As FileInfo In VerzondenfileArray
                 Dim strFileNaam As String
@@ -98,10 +100,10 @@ Partial Public Class MainWindow
                     ' lookups below match on this id.
                     strDeclID = strFileNaam.Substring(0, 12)
                     If lPos > 16 Then
-                        ' This takes 36 characters from index 15, so such names must be at least
-                        ' 51 characters long. A shorter one throws, and the Catch then ends the
-                        ' whole listing.
-                        strConversatieId = strFileNaam.Substring(15, 36)
+                        ' This takes up to 36 characters from position 16. Mid does not throw on a
+                        ' name shorter than 51 characters, so such a file does not end the whole
+                        ' listing.
+                        strConversatieId = Mid(strFileNaam, 16, 36)
                     Else
                         ' When "Dorviren" starts exactly at position 16 there is no separate
                         ' conversation id, so the claim id stands in. The duplicate check below
@@ -142,8 +144,8 @@ Partial Public Class MainWindow
                             strStatusStyle = "Normal"
                         End If
 
-                        ' Items already in the collection are kept as they are, so reloading does
-                        ' not add duplicates or refresh their status.
+                        ' Items added earlier in this fill are kept as they are, so a claim is not
+                        ' added twice.
                         Dim bAlGecontroleerd As Boolean = False
                         For Each item As SolveNor.Request.DorvirenBestand In Dorviren_Bestanden_Archief
                             If item.Declaratie_ConversatieId = strConversatieId And strConversatieId <> "" Then
@@ -194,8 +196,8 @@ Partial Public Class MainWindow
                         ' shown.
                         lToegevoegd += 1
                     Else
-                        ' Below the starting number, the first matching item from an earlier load
-                        ' is removed. This way, raising the starting number trims the list.
+                        ' Below the starting number, the first matching item already in the list
+                        ' is removed.
                         Dim bAlGecontroleerd As Boolean = False
                         For Each item As SolveNor.Request.DorvirenBestand In Dorviren_Bestanden_Archief
                             If item.Declaratie_ConversatieId = strConversatieId And strConversatieId <> "" Then

@@ -483,19 +483,18 @@ Partial Public Class MainWindow
                                     objNewTableHeader.Columns(2).AutoFit()
                                 End If
 
-                                ' The count is reset so the styling pass below addresses table row
-                                ' 1 for the first record again.
-                                intTeller = 0
+                                ' The styling pass starts again at the second record, in table row
+                                ' 2, as the fill loop did. The first record is not in this table.
+                                intTeller = 1
 
-                                cvsDocumentBestand.View.MoveCurrentToFirst()
+                                cvsDocumentBestand.View.MoveCurrentToPosition(1)
 
-                                ' hanteer de waarde van de eerste rij
+                                ' hanteer de waarde van de tweede rij
                                 drvRegelObj = cvsDocumentBestand.View.CurrentItem
 
                                 ' This second pass runs only after the column widths are fixed,
                                 ' because merging cells changes the column count of a row. Record
-                                ' k is styled in table row k, so the first record is matched
-                                ' against the header row here, just as in the fill loop.
+                                ' k is styled in table row k, just as in the fill loop.
                                 Do While Not drvRegelObj Is Nothing
 
                                     intTeller = intTeller + 1

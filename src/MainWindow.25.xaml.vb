@@ -94,12 +94,10 @@ Partial Public Class MainWindow
 
 
     Private Async Sub VulLijstVerzondenDeclaraties_Filter_Actueel(sender As Object, e As RoutedEventArgs)
-        Dorviren_Bestanden_Actueel.Clear()
         Dim blnOK As Boolean = Await VulLijstVerzondenDeclaraties_Actueel()
     End Sub
 
     Private Async Sub VulLijstVerzondenDeclaraties_Filter_Archief(sender As Object, e As RoutedEventArgs)
-        Dorviren_Bestanden_Archief.Clear()
         Dim blnOK As Boolean = Await VulLijstVerzondenDeclaraties_Archief()
     End Sub
 

@@ -202,7 +202,8 @@ Partial Public Class MainWindow
         'Decl20006662_35.pdf
         iPos = InStr(sSafeFileName, "decl", vbBinaryCompare)
         If iPos Then
-            theDecl_ID = sSafeFileName.Substring(iPos + 4)
+            ' InStr is 1-based, so the text after "decl" starts at index iPos + 3.
+            theDecl_ID = sSafeFileName.Substring(iPos + 3)
             iPos = InStr(theDecl_ID, "_", vbBinaryCompare)
             ' InStr is 1-based, so Substring(0, iPos - 1) keeps exactly the text before the
             ' underscore.
@@ -568,11 +569,14 @@ Partial Public Class MainWindow
                     Next
                 End If
             End If
+            ' A certificate that every pass rejected is not returned.
+            If Not bFound Then oPersonalCert = Nothing
             ' The not-found message depends on bMsgbox, but the error message in the Catch is
             ' always shown.
             If Not bFound And bMsgbox Then MessageBox.Show("Het certificaat kan niet worden geopend.", m_strAppTitle, MessageBoxButton.OK, MessageBoxImage.Information)
         Catch ex As Exception
             MessageBox.Show("GetSecurityCertificate_Dorviren fout:" & Environment.NewLine & Environment.NewLine & ex.Message, m_strAppTitle, MessageBoxButton.OK, MessageBoxImage.Information)
+            oPersonalCert = Nothing
         Finally
             ' Closed in Finally so the store is released on every path, including exceptions.
             If store IsNot Nothing Then store.Close()

@@ -187,9 +187,17 @@ Partial Public Class MainWindow
 
             Dim myProcess As New Process
 
-            myProcess.StartInfo.FileName = GetDefaultBrowser(Me)
+            ' When neither registry key names a browser, GetDefaultBrowser returns its error text
+            ' instead of a path. That text is shown and nothing is started.
+            Dim strBrowser As String = GetDefaultBrowser(Me)
+            If strBrowser.StartsWith("ERROR:") Then
+                MessageBox.Show(strBrowser, m_strAppTitle, MessageBoxButton.OK, MessageBoxImage.Information)
+                Exit Sub
+            End If
+            myProcess.StartInfo.FileName = strBrowser
             myProcess.StartInfo.Arguments = strStartURL
             myProcess.Start()
+            myProcess.Dispose()
 
         Else
 

@@ -119,13 +119,13 @@ Partial Public Class MainWindow
                 Dim dParameter As Double
                 If iPos > 9 Then
                     ' iPos is the 1-based position of '-' in "-DECL", so index iPos - 2 is the
-                    ' character just before it. The loop walks left while each character has Val >
-                    ' 0 and collects those digits. For "ABCDE_1234-DECL", '-' is at 11 and strId
-                    ' becomes "1234". A '0' digit also ends the scan, so "1034" yields "34".
+                    ' character just before it. The loop walks left while each character is a digit
+                    ' and collects those digits. For "ABCDE_1034-DECL", '-' is at 11 and strId
+                    ' becomes "1034".
                     strId = strSafeFileName.Substring(iPos - 2, 1)
                     Do
                         iPos -= 1
-                        If Not (Val(strSafeFileName.Substring(iPos - 2, 1)) > 0) Then
+                        If Not Char.IsDigit(strSafeFileName(iPos - 2)) Then
                             Exit Do
                         End If
                         strId = strSafeFileName.Substring(iPos - 2, 1) & strId
@@ -236,7 +236,7 @@ Partial Public Class MainWindow
                     ' 123. Without "decl" the value stays 0.
                     lDeclaratieId = InStr(strSafeFileName, "decl")
                     If lDeclaratieId <> 0 Then
-                        lDeclaratieId = CLng(Val(strSafeFileName.Substring(CInt(lDeclaratieId + 4))))
+                        lDeclaratieId = CLng(Val(strSafeFileName.Substring(CInt(lDeclaratieId + 3))))
                     End If
                     ' Zero-padded to 12 digits, so 123 becomes "000000000123 - <name>.fct".
                     strNewName = Format(lDeclaratieId, "000000000000") & " - " & strNewName
@@ -286,7 +286,7 @@ Partial Public Class MainWindow
                         End If
                     End With
                     strRecord = String.Format("{0}/{1}", iCurrentRecord.ToString(), iSelectedItemsCount.ToString())
-                    strStatus = String.Format("SolveNor: indienen declaratie {0}... gereed. ", strRecord) & String.Format("Resultaat: {0}.", strConversatieId & String.Format(" Declaratie id: {0}.", strConversatieId))
+                    strStatus = String.Format("SolveNor: indienen declaratie {0}... gereed. ", strRecord) & String.Format("Resultaat: {0}.", strConversatieId & String.Format(" Declaratie id: {0}.", lDeclaratieId))
                     lblStatusBarAccesstext.Content = strStatus
                     strSafeFileName = strDorvirenId & " - "
                     If strConversatieId <> "" Then
@@ -314,11 +314,12 @@ Partial Public Class MainWindow
                 lblStatusBarAccesstext.Content = strStatus
                 Dorviren_EDPService_Indienen_Nieuw = False
             Finally
-                ' Finally runs on every exit, including the Exit Function returns above, so this
-                ' text replaces any failure status. lDeclaratieId is only assigned after a
-                ' successful send.
-                strStatus = String.Format("SolveNor: indienen declaratie {0}... gereed.", lDeclaratieId.ToString())
-                lblStatusBarAccesstext.Content = strStatus
+                ' Finally runs on every exit, including the Exit Function returns above. Only a
+                ' successful send ends with this text, so a failure status stays in view.
+                If Dorviren_EDPService_Indienen_Nieuw Then
+                    strStatus = String.Format("SolveNor: indienen declaratie {0}... gereed.", lDeclaratieId.ToString())
+                    lblStatusBarAccesstext.Content = strStatus
+                End If
             End Try
             ' The Exit Function returns above never reach this, so a zip left by the size check is
             ' removed only by a later call. Every .zip in m_strCurrentPath is deleted, not only

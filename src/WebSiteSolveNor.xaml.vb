@@ -83,6 +83,7 @@ Partial Public Class windowsWebSiteSolveNor
                 rivb6Settings.SetValue("Width_DorvirenSite", Me.Width)
                 rivb6Settings.SetValue("Height_DorvirenSite", Me.Height)
             End If
+            rivb6Settings.Close()
         End If
     End Sub
 

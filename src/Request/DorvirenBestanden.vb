@@ -23,25 +23,28 @@ Implements IObservable
     End Property
 
     Public Sub ListItems_SetColumnWidth() Implements IObservable.ListItems_SetColumnWidth
-        ' The 1x1 bitmap only supplies a Graphics for MeasureString. Nothing is drawn on it.
-        Using grafischObject As Graphics = Graphics.FromImage(New Bitmap(1, 1))
-            Dim declaratieFontStyle As FontStyle = Me.Declaratie_FontStyle_Bold
+        Dim declaratieFontStyle As FontStyle = Me.Declaratie_FontStyle_Bold
+        ' The 1x1 bitmap only supplies a Graphics for MeasureString. Nothing is drawn on it. The
+        ' bitmap and the two fonts are made once per call and released at its end.
+        Using bitmap As New Bitmap(1, 1), grafischObject As Graphics = Graphics.FromImage(bitmap),
+              lettertypeKop As New Font("Segoe UI", 10, FontStyle.Regular, GraphicsUnit.Pixel),
+              lettertypeCel As New Font("Segoe UI", 12, declaratieFontStyle, GraphicsUnit.Pixel)
             ' Headers are measured at 10 px regular to seed each column's minimum, so a column is
             ' never narrower than its header text.
-            Dim declaratie_ID_TabDents_As_String_Width As Single = grafischObject.MeasureString("Decl.nr.", New Font("Segoe UI", 10, FontStyle.Regular, GraphicsUnit.Pixel)).Width
-            Dim declaratie_ID_As_String_Width As Single = grafischObject.MeasureString("Dorviren ID", New Font("Segoe UI", 10, FontStyle.Regular, GraphicsUnit.Pixel)).Width
-            Dim declaratie_Status_As_String_Width As Single = grafischObject.MeasureString("Status", New Font("Segoe UI", 10, FontStyle.Regular, GraphicsUnit.Pixel)).Width
+            Dim declaratie_ID_TabDents_As_String_Width As Single = grafischObject.MeasureString("Decl.nr.", lettertypeKop).Width
+            Dim declaratie_ID_As_String_Width As Single = grafischObject.MeasureString("Dorviren ID", lettertypeKop).Width
+            Dim declaratie_Status_As_String_Width As Single = grafischObject.MeasureString("Status", lettertypeKop).Width
             Try
                 For Each bestand In Me.dorvirenBestanden
                     If bestand IsNot Nothing Then
                         With bestand
                             ' Cell text is measured at 12 px in the list's style, and only the
                             ' widest value per column is kept.
-                            Dim declaratieWidth As Single = grafischObject.MeasureString(.Declaratie_ID_MeldaVik_As_String, New Font("Segoe UI", 12, declaratieFontStyle, GraphicsUnit.Pixel)).Width
+                            Dim declaratieWidth As Single = grafischObject.MeasureString(.Declaratie_ID_MeldaVik_As_String, lettertypeCel).Width
                             If declaratieWidth > declaratie_ID_TabDents_As_String_Width Then declaratie_ID_TabDents_As_String_Width = declaratieWidth
-                            declaratieWidth = grafischObject.MeasureString(.Declaratie_ID_As_String, New Font("Segoe UI", 12, declaratieFontStyle, GraphicsUnit.Pixel)).Width
+                            declaratieWidth = grafischObject.MeasureString(.Declaratie_ID_As_String, lettertypeCel).Width
                             If declaratieWidth > declaratie_ID_As_String_Width Then declaratie_ID_As_String_Width = declaratieWidth
-                            declaratieWidth = grafischObject.MeasureString(.Declaratie_Status_As_String, New Font("Segoe UI", 12, declaratieFontStyle, GraphicsUnit.Pixel)).Width
+                            declaratieWidth = grafischObject.MeasureString(.Declaratie_Status_As_String, lettertypeCel).Width
                             If declaratieWidth > declaratie_Status_As_String_Width Then declaratie_Status_As_String_Width = declaratieWidth
                         End With
                     End If
