@@ -21,6 +21,21 @@ Imports Microsoft.Web.WebView2.Wpf
 
 Imports SolveNor.Functions
 
+Imports System.Drawing.Printing.PrinterSettings
+Imports System.Drawing.Graphics
+Imports System.Drawing.PointF
+Imports System.Drawing.Font
+Imports System.Drawing.Color
+Imports System.Drawing.Imaging
+Imports System.Drawing.Bitmap
+Imports System.Drawing.RectangleF
+Imports System.Drawing.Size
+Imports System.Drawing.SystemIcons
+Imports System.Security.Permissions
+Imports System.Xml.Xsl
+Imports System.Net.WebRequestMethods
+Imports System.Windows.Documents.FixedPage
+
 Partial Public Class MainWindow
     Inherits Window
 
