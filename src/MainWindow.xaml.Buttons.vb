@@ -15,7 +15,7 @@ Partial Public Class MainWindow
     ''' </summary>
     Private Async Sub RefreshListIndienen(sender As Object, e As RoutedEventArgs)
         Try
-            Dim blnOK As Boolean = Await VulLijstTeVerzenden()
+            Await VulLijstTeVerzenden()
         Catch ex As Exception
             MessageBox.Show("RefreshListIndienen fout" & Environment.NewLine & ex.Message, m_strAppTitle, MessageBoxButton.OK, MessageBoxImage.Information)
         End Try
@@ -24,7 +24,7 @@ Partial Public Class MainWindow
         ' Nothing is refreshed while loading is in progress, and the progress bar is not shown
         ' either.
         If m_bIsLoading Then Return
-        Dim blnOK As Boolean = Await WaitingProgressBar_Show()
+        Await WaitingProgressBar_Show()
         Dim iCount As Integer = 0
         ' The list count is read before the Try, so the label in Finally still reflects the list
         ' if the download count fails and iCount stays 0.
@@ -49,7 +49,7 @@ Partial Public Class MainWindow
 
     Private Async Sub SetEnabled_Tab_Start_Group_Home_Button_Indienen()
         If m_bIsLoading Then Return
-        Dim blnOK As Boolean = Await WaitingProgressBar_Show()
+        Await WaitingProgressBar_Show()
         Dim iCountSelected As Integer = 0
         Dim iCountDeclaraties As Integer = lstIndienen.Items.Count
         ' DefaultDisable Group "Indienen"
@@ -94,11 +94,11 @@ Partial Public Class MainWindow
 
 
     Private Async Sub VulLijstVerzondenDeclaraties_Filter_Actueel(sender As Object, e As RoutedEventArgs)
-        Dim blnOK As Boolean = Await VulLijstVerzondenDeclaraties_Actueel()
+        Await VulLijstVerzondenDeclaraties_Actueel()
     End Sub
 
     Private Async Sub VulLijstVerzondenDeclaraties_Filter_Archief(sender As Object, e As RoutedEventArgs)
-        Dim blnOK As Boolean = Await VulLijstVerzondenDeclaraties_Archief()
+        Await VulLijstVerzondenDeclaraties_Archief()
     End Sub
 
 End Class

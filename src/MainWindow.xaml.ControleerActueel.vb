@@ -16,7 +16,6 @@ Partial Public Class MainWindow
         ' Resets the overview to the no-selection state, then looks up returned messages, PDFs and
         ' extra documents for the first selected claim. Only the first selected claim is handled,
         ' because the loop below ends with Exit For.
-        Dim currentItems As Double = Me.lstVerzondenDeclaraties_Actueel.SelectedItems.Count + 1
 
         ' While the list is loading, the method returns before changing anything, so the overview
         ' keeps its current state.
@@ -136,7 +135,7 @@ Partial Public Class MainWindow
                         If pdf_files.Length > 0 Then
                             ' Only the first matching PDF is used. Dir returns just the file name,
                             ' not the full path.
-                            Dim file_PDF As String = Dir(pdf_files(0)).ToString().Trim()
+                            Dim file_PDF As String = Dir(pdf_files(0)).Trim()
                             Me.Tab_Actueel_Group_PDF_Button_PDF.ToolTip = "PDF openen met declaratie " & CType(Me.lstVerzondenDeclaraties_Actueel.SelectedValue, DorvirenBestand).Declaratie_ID_MeldaVik_As_String
                             ' If the text is still the placeholder, it is replaced instead of
                             ' appended. The InStr check is case-sensitive and stops the same file
@@ -175,7 +174,7 @@ Partial Public Class MainWindow
                         Me.Tab_Actueel_Group_ExtraInfo_Button_ExtraInfo.Visibility = Visibility.Collapsed
                     Else
                         If extrainfo_files.Length > 0 Then
-                            Dim file_ExtraInfo As String = Dir(extrainfo_files(0)).ToString().Trim()
+                            Dim file_ExtraInfo As String = Dir(extrainfo_files(0)).Trim()
                             Me.Tab_Actueel_Group_ExtraInfo_Button_ExtraInfo.ToolTip = "Extra informatie openen met declaratie " & CType(Me.lstVerzondenDeclaraties_Actueel.SelectedValue, DorvirenBestand).Declaratie_ID_MeldaVik_As_String
                             If strRead = m_strGeenRetourInformatie Then
                                 strRead = "Extra informatie beschikbaar: " & file_ExtraInfo

@@ -48,8 +48,7 @@ Partial Public Class MainWindow
 
             If Me.lstVerzondenDeclaraties_Archief.SelectedItems.Count = 0 Then
             Else
-                If Await WaitingProgressBar_Show() Then
-                End If
+                Await WaitingProgressBar_Show()
 
                 Me.lblVerzondenDeclaraties_Archief.Content = String.Format("{0} verzonden declaraties. Van de geselecteerde declaratie: {1} staat het Dorviren ID in het klembord", Me.lstVerzondenDeclaraties_Archief.Items.Count.ToString, CType(Me.lstVerzondenDeclaraties_Archief.SelectedValue, SolveNor.Request.DorvirenBestand).Declaratie_ID_MeldaVik_As_String)
                 Me.Tab_Archief_Group_Dorviren_Button_Dorviren.IsEnabled = True
@@ -86,9 +85,9 @@ Partial Public Class MainWindow
                                         ' Widths come from the first item plus 0, 2 and 1 units of
                                         ' padding, and column 0 is left alone. This needs at least
                                         ' one item, which the Count check above ensures.
-                                        .Item(1).Width = CType(Me.Dorviren_Bestanden_Archief.Item(0).Width_Declaratie_ID_MeldaVik + 0.0F, Double)
-                                        .Item(2).Width = CType(Me.Dorviren_Bestanden_Archief.Item(0).Width_Declaratie_ID_Bold + 2.0F, Double)
-                                        .Item(3).Width = CType(Me.Dorviren_Bestanden_Archief.Item(0).Width_Declaratie_Status_Bold + 1.0F, Double)
+                                        .Item(1).Width = Me.Dorviren_Bestanden_Archief.Item(0).Width_Declaratie_ID_MeldaVik + 0.0F
+                                        .Item(2).Width = Me.Dorviren_Bestanden_Archief.Item(0).Width_Declaratie_ID_Bold + 2.0F
+                                        .Item(3).Width = Me.Dorviren_Bestanden_Archief.Item(0).Width_Declaratie_Status_Bold + 1.0F
                                     End With
                                     .Items.Refresh()
                                     .BringIntoView()
@@ -120,7 +119,7 @@ Partial Public Class MainWindow
                             If as_RetourFiles_PDF.Length > 0 Then
                                 ' Dir yields just the file name of the first match, without its
                                 ' path. Only that one name is shown.
-                                strNieuwsteBestand_PDF = Dir(as_RetourFiles_PDF(0), FileAttribute.Normal).ToString.Trim
+                                strNieuwsteBestand_PDF = Dir(as_RetourFiles_PDF(0), FileAttribute.Normal).Trim
                                 Me.Tab_Archief_Group_PDF_Button_PDF.ToolTip = "PDF openen met declaratie " + CType(Me.lstVerzondenDeclaraties_Archief.SelectedValue, SolveNor.Request.DorvirenBestand).Declaratie_ID_MeldaVik_As_String
                                 ' While the buffer is still the placeholder, it is replaced rather
                                 ' than appended to.
@@ -159,7 +158,7 @@ Partial Public Class MainWindow
                             Me.Tab_Archief_Group_ExtraInfo_Button_ExtraInfo.IsEnabled = False
                         Else
                             If as_RetourFiles_Overig.Length > 0 Then
-                                strNieuwsteBestand_Overig = Dir(as_RetourFiles_Overig(0), FileAttribute.Normal).ToString.Trim
+                                strNieuwsteBestand_Overig = Dir(as_RetourFiles_Overig(0), FileAttribute.Normal).Trim
                                 Me.Tab_Archief_Group_ExtraInfo_Button_ExtraInfo.ToolTip = "Extra informatie openen met declaratie " + CType(Me.lstVerzondenDeclaraties_Archief.SelectedValue, SolveNor.Request.DorvirenBestand).Declaratie_ID_MeldaVik_As_String
                                 If strBuffer = m_strGeenRetourInformatie Then
                                     strBuffer = "Extra informatie beschikbaar: " + strNieuwsteBestand_Overig
@@ -220,8 +219,7 @@ Partial Public Class MainWindow
         ''' </summary>
         Private Async Sub Dorviren_EDPService_Indienen(ByVal sender As Object, ByVal e As RoutedEventArgs)
             Try
-                If Await WaitingProgressBar_Show() Then
-                End If
+                Await WaitingProgressBar_Show()
 
                 Dim i As Integer = 0
                 ' The total is taken before the loop and passed to each call together with the
@@ -230,14 +228,12 @@ Partial Public Class MainWindow
 
                 ''UPLOADEN Dorviren_Upload_DeclaratieOpgeleverd
                 For Each oRequest As SolveNor.Request.DorvirenBestand In Me.lstIndienen.SelectedItems
-                    Dim i_Deel As Long = InStr(oRequest.Declaratie_FileName, "Dorviren")
-
-                    Dim lngFileSize As Long = 0
+                    Dim lngDeclaratieId As Long = 0
                     Dim strFileName As String = oRequest.Declaratie_FileName
-                    Dim strFileName_With_Path As String = oRequest.Declaratie_BodyTekst
+                    Dim strSafeFileName As String = oRequest.Declaratie_BodyTekst
                     ' Incremented before the call, so the first file is number 1.
                     i += 1
-                    If Not Dorviren_EDPService_Indienen_Nieuw(strFileName, i, strFileName_With_Path, iNumberOf_Declaraties, lngFileSize) Then
+                    If Not Dorviren_EDPService_Indienen_Nieuw(strFileName, i, strSafeFileName, iNumberOf_Declaraties, lngDeclaratieId) Then
 
                         ' With unset web service addresses, a settings message is shown and the
                         ' next file is tried without asking to abort.
@@ -258,14 +254,13 @@ Partial Public Class MainWindow
                     Else
                         ' The file is moved only after a successful send. If the move fails, the
                         ' file stays in place and the user is informed.
-                        If Me.SendToDirectoryVerzonden(strFileName, strFileName_With_Path, lngFileSize) = False Then
-                            MessageBox.Show("Het bestand '" & strFileName_With_Path & "'is verzonden, maar NIET automatisch verplaatst naar " & Me.m_strCurrentPath & "Verzonden", m_strAppTitle, MessageBoxButton.YesNoCancel, MessageBoxImage.Information, MessageBoxResult.Cancel)
+                        If Me.SendToDirectoryVerzonden(strFileName, strSafeFileName, lngDeclaratieId) = False Then
+                            MessageBox.Show("Het bestand '" & strSafeFileName & "'is verzonden, maar NIET automatisch verplaatst naar " & Me.m_strCurrentPath & "Verzonden", m_strAppTitle, MessageBoxButton.YesNoCancel, MessageBoxImage.Information, MessageBoxResult.Cancel)
                         End If
                     End If
                 Next
 
-                If Await Me.VulLijstTeVerzenden Then
-                End If
+                Await Me.VulLijstTeVerzenden
 
             Catch eError As Exception
                 ' An exception stops the remaining files. Files already sent stay sent.

@@ -184,11 +184,9 @@ Partial Public Class MainWindow
 
     Private Sub CmdHelp_Click(ByVal sender As Object, ByVal e As System.Windows.RoutedEventArgs) Handles cmdHelp.Click
         If m_strPathHelpFile <> "" Then
-            Dim processStart As System.Diagnostics.Process
-
             Try
                 ' The help file opens with whatever program is associated with its type.
-                processStart = System.Diagnostics.Process.Start(m_strPathHelpFile)
+                System.Diagnostics.Process.Start(m_strPathHelpFile)
             Catch ex As Exception
                 MessageBox.Show("cmdHelp_Click fout" & Environment.NewLine & ex.Message, m_strAppTitle, MessageBoxButton.OK, MessageBoxImage.Asterisk)
 
@@ -408,7 +406,7 @@ Partial Public Class MainWindow
 
                     ' A file longer than Integer.MaxValue bytes overflows the conversion. The
                     ' Catch then leaves the result as Nothing.
-                    myBinaryFileContent = br.ReadBytes(CType(binaryFile.Length, Integer)).ToArray
+                    myBinaryFileContent = br.ReadBytes(CType(binaryFile.Length, Integer))
 
                     binaryFile.Close()
                 End Using

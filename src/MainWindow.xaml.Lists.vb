@@ -243,7 +243,7 @@ Partial Public Class MainWindow
             Dim i As Integer = 0
             For Each style As String In styleName
                 Dim row As DataRow = dt.NewRow
-                row("Description") = style.ToString
+                row("Description") = style
                 ' The position in styleName is the index passed to ConvertIndex2TabelFormat.
                 ' Reorder or insert names only together with that mapping, or labels and Word
                 ' table formats drift apart.

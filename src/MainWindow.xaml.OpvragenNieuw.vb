@@ -107,28 +107,13 @@ Partial Public Class MainWindow
             sMessage &= " bericht ontvangen..."
             Me.lblStatusBarAccesstext.Content = sMessage
 
-            Dim nTotaal As Long = 0
             If berichten IsNot Nothing Then
                 If berichten.Count <> 0 Then
-                    nTotaal = berichten.Count
-                    Dim nTeller As Double = nTotaal
                     sMessage = "Opvragen te verwerken retourinformatie... bestand "
                     Me.lblStatusBarAccesstext.Content = sMessage
                     For Each bericht In berichten
 
                         Dim downloadUri As Uri = bericht.Basisgegevens.Payload.URL
-                        Dim fileSize As Long = bericht.Basisgegevens.Payload.Grootte
-                        Dim fileCheckSum As Checksum = bericht.Basisgegevens.Payload.Checksum
-                        Dim nationaleIdentiteit As Object = Nothing
-                        If bericht.Basisgegevens.BerichtInfo IsNot Nothing Then
-                            nationaleIdentiteit = bericht.Basisgegevens.BerichtInfo.URL
-                        End If
-
-
-                        If bericht.Verwerkingscontext IsNot Nothing Then
-                            For Each juiste In bericht.Verwerkingscontext
-                            Next
-                        End If
 
                         ' From here on, the id is the message's ReferentieId. It is replaced by
                         ' ConversatieId whenever that is non-empty. All duplicate checks, PDF
@@ -212,7 +197,7 @@ Partial Public Class MainWindow
 
                                 Dim bBevat_Voorloper As Boolean = False
                                 Dim objDorvirenBestand As SolveNor.Request.DorvirenBestand = Nothing
-                                Dim nFileSizeDeclaratie As Int64 = 0
+                                Dim nIDMeldaVik_As_Long As Int64 = 0
                                 Dim sIDMeldaVik_As_String As String = "0"
 
                                 If sFileName <> "" Then
@@ -261,16 +246,16 @@ Partial Public Class MainWindow
                                         ' does not start with digits. "004711" becomes 4711, and
                                         ' the string built from it on the next line is
                                         ' "000000004711", as the claim rows carry it.
-                                        nFileSizeDeclaratie = Val(sIDMeldaVik_As_String)
+                                        nIDMeldaVik_As_Long = Val(sIDMeldaVik_As_String)
 
-                                        sID_Dorviren_As_String = Format(nFileSizeDeclaratie, "000000000000")
+                                        sID_Dorviren_As_String = Format(nIDMeldaVik_As_Long, "000000000000")
 
                                         If bericht.Referentiegegevens.ConversatieId IsNot Nothing AndAlso bericht.Referentiegegevens.ConversatieId <> "" Then
                                             sConversatieId_Downloaden = bericht.Referentiegegevens.ConversatieId
                                         End If
 
                                         objDorvirenBestand = New SolveNor.Request.DorvirenBestand With {.Declaratie_FontStyle = sFontStyle, .Declaratie_FileName = strFilename, .Declaratie_BodyTekst = sBodyTekst, .Declaratie_ConversatieId = sConversatieId_Downloaden _
-                                            , .Declaratie_ID_Dorviren_As_String = sID_Dorviren_As_String, .Declaratie_ID_MeldaVik_As_Long = nFileSizeDeclaratie, .Declaratie_ID_MeldaVik_As_String = sIDMeldaVik_As_String _
+                                            , .Declaratie_ID_Dorviren_As_String = sID_Dorviren_As_String, .Declaratie_ID_MeldaVik_As_Long = nIDMeldaVik_As_Long, .Declaratie_ID_MeldaVik_As_String = sIDMeldaVik_As_String _
                                             , .Declaratie_Status_As_String = sValue_Status}
 
                                         sIDMeldaVik_As_String = GetDeclaratie_ID_MeldaVik_As_String(sFileName)
@@ -423,7 +408,7 @@ Partial Public Class MainWindow
                                                     ' gives "000000004711 - answer.xml". The id stays 0
                                                     ' when no sent claim file was matched, which gives
                                                     ' "000000000000 - answer.xml".
-                                                    Dim strFilename_Entry As String = Me.m_strCurrentPath & Format(nFileSizeDeclaratie, "000000000000") & " - " & bestandZip.FullName
+                                                    Dim strFilename_Entry As String = Me.m_strCurrentPath & Format(nIDMeldaVik_As_Long, "000000000000") & " - " & bestandZip.FullName
                                                     ' Entries whose resolved target falls outside the
                                                     ' program folder are skipped without a message.
                                                     ' Nothing else in the archive is affected.
@@ -454,7 +439,7 @@ Partial Public Class MainWindow
                                                         ' that carry the same entry name do not overwrite
                                                         ' each other. The same id still overwrites, because
                                                         ' of the True flag.
-                                                        Dim filePath As String = System.IO.Path.Combine(m_strCurrentPath & "Ontvangen\PDF\", Format(nFileSizeDeclaratie, "000000000000") & " - " & sConversatieId_Downloaden & " - " & bestandZip.FullName)
+                                                        Dim filePath As String = System.IO.Path.Combine(m_strCurrentPath & "Ontvangen\PDF\", Format(nIDMeldaVik_As_Long, "000000000000") & " - " & sConversatieId_Downloaden & " - " & bestandZip.FullName)
                                                         If Not IsPathInsideFolder(m_strCurrentPath & "Ontvangen\PDF\", filePath) Then
                                                             Continue For
                                                         End If
@@ -481,7 +466,7 @@ Partial Public Class MainWindow
                                                         ' kept under Ontvangen\Overig with the same naming
                                                         ' and confirmation as PDFs.
                                                         Directory.CreateDirectory(m_strCurrentPath & "Ontvangen\Overig")
-                                                        Dim filePathOverig As String = System.IO.Path.Combine(m_strCurrentPath & "Ontvangen\Overig\", Format(nFileSizeDeclaratie, "000000000000") & " - " & sConversatieId_Downloaden & " - " & bestandZip.FullName)
+                                                        Dim filePathOverig As String = System.IO.Path.Combine(m_strCurrentPath & "Ontvangen\Overig\", Format(nIDMeldaVik_As_Long, "000000000000") & " - " & sConversatieId_Downloaden & " - " & bestandZip.FullName)
                                                         If Not IsPathInsideFolder(m_strCurrentPath & "Ontvangen\Overig\", filePathOverig) Then
                                                             Continue For
                                                         End If
@@ -528,7 +513,6 @@ Partial Public Class MainWindow
                                                 ' confirmed below.
                                                 If InStr(strRFC822MessageText.ToLower, "pdf") <> 0 Then
                                                     'Voorloop voor pdf wordt niet aangepast
-                                                    Dim sStatus_PDF As String = String.Empty & " - 1 PDF bestand"
                                                 Else
 
                                                     Dim objDorvirenBestand_Retour As SolveNor.Request.DorvirenBestand = Nothing
@@ -665,7 +649,7 @@ Partial Public Class MainWindow
                                                             ' "Declareren", this gives "000000004711 -
                                                             ' Declareren - Dorviren claim.fct". The id is read
                                                             ' back from it just below.
-                                                            sFileName = Format(nFileSizeDeclaratie, "000000000000") & " - " & sValue_Status & " - " & sFileName
+                                                            sFileName = Format(nIDMeldaVik_As_Long, "000000000000") & " - " & sValue_Status & " - " & sFileName
 
                                                             Dim sFilename_Nieuw As String = sFileName
                                                             Dim sBodyTekst As String = String.Empty
@@ -681,16 +665,16 @@ Partial Public Class MainWindow
                                                             End If
 
                                                             sIDMeldaVik_As_String = GetDeclaratie_ID_MeldaVik_As_String(sFilename_Nieuw)
-                                                            nFileSizeDeclaratie = Val(sIDMeldaVik_As_String)
+                                                            nIDMeldaVik_As_Long = Val(sIDMeldaVik_As_String)
 
-                                                            sID_Dorviren_As_String = Format(nFileSizeDeclaratie, "000000000000")
+                                                            sID_Dorviren_As_String = Format(nIDMeldaVik_As_Long, "000000000000")
 
                                                             If bericht.Referentiegegevens.ConversatieId IsNot Nothing AndAlso bericht.Referentiegegevens.ConversatieId <> "" Then
                                                                 sConversatieId_Downloaden = bericht.Referentiegegevens.ConversatieId
                                                             End If
 
                                                             objDorvirenBestand = New SolveNor.Request.DorvirenBestand With {.Declaratie_FontStyle = sFontStyle, .Declaratie_FileName = strFileName_Rename, .Declaratie_BodyTekst = sBodyTekst, .Declaratie_ConversatieId = sConversatieId_Downloaden _
-                                                                        , .Declaratie_ID_Dorviren_As_String = sID_Dorviren_As_String, .Declaratie_ID_MeldaVik_As_Long = nFileSizeDeclaratie, .Declaratie_ID_MeldaVik_As_String = sIDMeldaVik_As_String _
+                                                                        , .Declaratie_ID_Dorviren_As_String = sID_Dorviren_As_String, .Declaratie_ID_MeldaVik_As_Long = nIDMeldaVik_As_Long, .Declaratie_ID_MeldaVik_As_String = sIDMeldaVik_As_String _
                                                                         , .Declaratie_Status_As_String = sValue_Status}
 
                                                             bBevat_Voorloper = (InStr(strRFC822MessageText, "Dorviren") > 0)

@@ -104,7 +104,6 @@ Partial Public Class MainWindow
             Me.lblStatusBarAccesstext.Content = strStatus
 
             Dim lngTotaal_Aantal_Declaraties As Long = 0
-            Dim dblProgress_Denominator As Double
 
             ' A Nothing response is the one case after the certificate check that returns False.
             If Not result Is Nothing Then
@@ -113,7 +112,6 @@ Partial Public Class MainWindow
                 If result.AantalResultaten <> 0 Then
                     lngTotaal_Aantal_Declaraties = result.AantalResultaten
                     Dim lngCount As Long = 0
-                    dblProgress_Denominator = CType(lngTotaal_Aantal_Declaraties, Double)
                     strStatus = "Opvragen te verwerken retourinformatie... bestand "
                     Me.lblStatusBarAccesstext.Content = strStatus
                     For Each declaratie As SolveNor.svcDownloaden.Declaratie In result.Resultaten

@@ -82,13 +82,13 @@ Partial Public Class MainWindow
 
                 Dim iPosStart_BodyTekst As Int32 = InStr(foundFileName, "Dorviren", CompareMethod.Binary)
                 Dim conversatieID As String = String.Empty
-                Dim iPosStart_Conversatie_ID As String = String.Empty
+                Dim declID_Dorviren_String As String = String.Empty
                 Dim declFontStyle As String = "Normal"
                 If iPosStart_BodyTekst > 0 Then
                     ' InStr is 1-based and Substring is 0-based, hence the -1. For example,
                     ' "xDorviren1.fct" gives 2 and keeps "Dorviren1.fct".
                     BodyTekst = foundFileName.Substring(iPosStart_BodyTekst - 1)
-                    iPosStart_Conversatie_ID = ""
+                    declID_Dorviren_String = ""
                     If iPosStart_BodyTekst > 16 Then
                         conversatieID = ""
                     End If
@@ -106,7 +106,7 @@ Partial Public Class MainWindow
                                        .Declaratie_FileName = dorvirenBestand,
                                        .Declaratie_BodyTekst = BodyTekst,
                                        .Declaratie_ConversatieId = conversatieID,
-                                       .Declaratie_ID_Dorviren_As_String = iPosStart_Conversatie_ID,
+                                       .Declaratie_ID_Dorviren_As_String = declID_Dorviren_String,
                                        .Declaratie_Status_As_String = "",
                                        .Declaratie_ID_MeldaVik_As_Long = declID_TabDents_Long,
                                        .Declaratie_ID_MeldaVik_As_String = declID_TabDents_String
@@ -186,9 +186,6 @@ Partial Public Class MainWindow
 
             'Verzonden - Actueel, Set DorvirenConversatie on active objects
 
-            Dim iTotal_Records As Double = lstVerzondenDeclaraties_Actueel.SelectedItems.Count
-            Dim iDeclaratieConversatieMessages_Received_GefilterdRekening As Long = 0
-
             lblVerzondenDeclaraties_StatusDorviren_Actueel.Content = "Geen laatste informatie van Dorviren opgevraagd"
 
             Dim messageStatus As String = String.Empty
@@ -201,11 +198,6 @@ Partial Public Class MainWindow
                 ' selects the query by conversation ID; anything else is treated as the old
                 ' format.
                 If InStr(dorvirenBestand.Declaratie_FileName, "Dorviren") > 16 Then
-                    Dim conversatieID As String = ""
-                    ' This takes up to 36 characters from position 16. Mid does not throw on a
-                    ' shorter name.
-                    Dim declaratieID_String As String = Mid(dorvirenBestand.Declaratie_FileName, 16, 36)
-
                     bestandName = dorvirenBestand.Declaratie_FileName
                     messageStatus = "Raadplegen declaratiestatus... bestand " & bestandName
                     lblStatusBarAccesstext.Content = messageStatus
@@ -222,11 +214,9 @@ Partial Public Class MainWindow
                     bestandName = dorvirenBestand.Declaratie_FileName
                     'Bestand in oud formaat
                     declaratieID = CLng(Val(bestandName))
-                    iDeclaratieConversatieMessages_Received_GefilterdRekening += 1
                     Dim declaratieLijst As New svcDownloaden.ArrayOfDeclaratieId
 
                     declaratieLijst.Add(declaratieID)
-                    iDeclaratieConversatieMessages_Received_GefilterdRekening += 1
                     messageStatus = "Raadplegen declaratiestatus... bestand " & bestandName
                     lblStatusBarAccesstext.Content = messageStatus
 
@@ -263,9 +253,6 @@ Partial Public Class MainWindow
 
             'Verzonden - Archief, Set DorvirenConversatie on active objects
 
-            Dim iTotal_Records As Double = lstVerzondenDeclaraties_Archief.SelectedItems.Count
-            Dim iDeclaratieConversatieMessages_Received_GefilterdRekening As Long = 0
-
             lblVerzondenDeclaraties_StatusDorviren_Archief.Content = "Geen laatste informatie van Dorviren opgevraagd"
 
             Dim messageStatus As String = String.Empty
@@ -276,9 +263,6 @@ Partial Public Class MainWindow
                 ' The same position rule as for current claims decides between the conversation-ID
                 ' query and the old format.
                 If InStr(dorvirenBestand.Declaratie_FileName, "Dorviren") > 16 Then
-                    Dim conversatieID As String = ""
-                    Dim declaratieID_String As String = Mid(dorvirenBestand.Declaratie_FileName, 16, 36)
-
                     bestandName = dorvirenBestand.Declaratie_FileName
                     messageStatus = "Raadplegen declaratiestatus... bestand " & bestandName
                     lblStatusBarAccesstext.Content = messageStatus
@@ -293,11 +277,9 @@ Partial Public Class MainWindow
                     bestandName = dorvirenBestand.Declaratie_FileName
                     'Bestand in oud formaat
                     declaratieID = CLng(Val(bestandName))
-                    iDeclaratieConversatieMessages_Received_GefilterdRekening += 1
                     Dim declaratieLijst As New svcDownloaden.ArrayOfDeclaratieId
 
                     declaratieLijst.Add(declaratieID)
-                    iDeclaratieConversatieMessages_Received_GefilterdRekening += 1
                     messageStatus = "Raadplegen declaratiestatus... bestand " & bestandName
                     lblStatusBarAccesstext.Content = messageStatus
 

@@ -195,9 +195,9 @@ Partial Public Class MainWindow
           .ItemsSource = Me.Dorviren_Bestanden_Actueel
           ' This expects the view to be a GridView with at least four columns.
           With DirectCast(.View, GridView).Columns
-            .Item(1).Width = CDbl(Me.Dorviren_Bestanden_Actueel(0).Width_Declaratie_ID_MeldaVik + 0)
-            .Item(2).Width = CDbl(Me.Dorviren_Bestanden_Actueel(0).Width_Declaratie_ID_Bold + 4)
-            .Item(3).Width = CDbl(Me.Dorviren_Bestanden_Actueel(0).Width_Declaratie_Status_Bold + 1)
+            .Item(1).Width = Me.Dorviren_Bestanden_Actueel(0).Width_Declaratie_ID_MeldaVik + 0
+            .Item(2).Width = Me.Dorviren_Bestanden_Actueel(0).Width_Declaratie_ID_Bold + 4
+            .Item(3).Width = Me.Dorviren_Bestanden_Actueel(0).Width_Declaratie_Status_Bold + 1
           End With
 
           .Items.Refresh()

@@ -298,7 +298,7 @@ Partial Public Class MainWindow
         Return True
     End Function
     Private Async Sub Check_IsAlive_Async(sender As Object, e As RoutedEventArgs)
-        Dim bCanPing As Boolean = Await WaitingProgressBar_Show()
+        Await WaitingProgressBar_Show()
 
         If Not Await Dorviren_Check_IsAlive_Async() Then
             ' "Niet bepaald" in either URL field means no webservice endpoint has been configured.

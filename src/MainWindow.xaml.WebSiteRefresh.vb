@@ -168,8 +168,6 @@ Partial Public Class MainWindow
             svcZoekVerzoek.Zoekpad = zoekpad
 
 
-            Dim zoekpadResult As New svcBerichtuitwisselingPull.ZoekpadOpBerichttype
-
             ' The named endpoint configuration must exist. Its address is replaced by
             ' URL_SolveNor_Downloaden.
             Dim pullService = New svcBerichtuitwisselingPull.BerichtuitwisselingPullServiceClient("BerichtuitwisselingPullServiceV2Soap12")

@@ -194,8 +194,8 @@ Partial Public Class windowsWebSiteSolveNor
                 Try
                     Dim diLocation As DirectoryInfo = Nothing
                     diLocation = Directory.CreateDirectory(m_strUserProfile_AppData_Directory_Temp)
-                    Dim instaceEnv As CoreWebView2Environment = Await CoreWebView2Environment.CreateAsync(Nothing, diLocation.FullName, Nothing)
-                    Await WebBrowser_Dorviren.EnsureCoreWebView2Async(instaceEnv)
+                    Dim instanceEnv As CoreWebView2Environment = Await CoreWebView2Environment.CreateAsync(Nothing, diLocation.FullName, Nothing)
+                    Await WebBrowser_Dorviren.EnsureCoreWebView2Async(instanceEnv)
                     lblStatusBar_Browser.Content = "Browser Edge"
                     imgStatusbar_BrowserStatus.Source = New BitmapImage(New Uri("Images/edge_" & m_strExtraSmallImageSource & ".png", System.UriKind.Relative))
                 Catch ex As Exception
@@ -208,8 +208,8 @@ Partial Public Class windowsWebSiteSolveNor
                 Try
                     Dim diLocation As DirectoryInfo = Nothing
                     diLocation = Directory.CreateDirectory(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "MeldaVik\Database Test\Temp\"))
-                    Dim instaceEnv As CoreWebView2Environment = Await CoreWebView2Environment.CreateAsync(Nothing, diLocation.FullName, Nothing)
-                    Await WebBrowser_Dorviren.EnsureCoreWebView2Async(instaceEnv)
+                    Dim instanceEnv As CoreWebView2Environment = Await CoreWebView2Environment.CreateAsync(Nothing, diLocation.FullName, Nothing)
+                    Await WebBrowser_Dorviren.EnsureCoreWebView2Async(instanceEnv)
                     lblStatusBar_Browser.Content = "Browser Edge 2"
                     imgStatusbar_BrowserStatus.Source = New BitmapImage(New Uri("Images/edge_" & m_strExtraSmallImageSource & ".png", System.UriKind.Relative))
 
