@@ -47,7 +47,7 @@ Partial Public Class MainWindow
                     m_strErrorOpening = e.WebErrorStatus.ToString()
                 End If
 
-                If e.HttpStatusCode <> 200 Then
+                If e.HttpStatusCode <> HttpStatusCode.OK Then
                     lblStatusBarAccesstext.Content = "Openen is niet gelukt"
                 End If
 

@@ -19,8 +19,9 @@ Partial Public Class MainWindow
     Inherits System.Windows.Window
 
     ''' <summary>
-    ''' Maps a list index 0 to 13 to a numeric WdTableFormat value, e.g. index 4 gives 7 and index
-    ''' 13 gives 40. Any other index, negatives included, gives 15, the same as index 6.
+    ''' Maps a list index 0 to 13 to a WdTableFormat, e.g. index 4 gives wdTableFormatClassic4 and
+    ''' index 13 wdTableFormatWeb1. Any other index, negatives included, gives wdTableFormatColumns5,
+    ''' the same as index 6.
     ''' </summary>
     Private Function ConvertIndex2TabelFormat(iTableFormat As Integer) As WdTableFormat
         Dim oTableFormat As WdTableFormat
@@ -28,37 +29,36 @@ Partial Public Class MainWindow
         Try
             Select Case iTableFormat
                 Case Is = 0
-                    ' Index 0 stays 0, which is wdTableFormatNone, the same as the initial
-                    ' default.
-                    iTableFormat = 0
+                    ' Index 0 stays wdTableFormatNone, the same as the initial default.
+                    iTableFormat = WdTableFormat.wdTableFormatNone
                 Case Is = 1
-                    iTableFormat = 2
+                    iTableFormat = WdTableFormat.wdTableFormatSimple2
                 Case Is = 2
-                    iTableFormat = 3
+                    iTableFormat = WdTableFormat.wdTableFormatSimple3
                 Case Is = 3
-                    iTableFormat = 4
+                    iTableFormat = WdTableFormat.wdTableFormatClassic1
                 Case Is = 4
-                    iTableFormat = 7
+                    iTableFormat = WdTableFormat.wdTableFormatClassic4
                 Case Is = 5
-                    iTableFormat = 13
+                    iTableFormat = WdTableFormat.wdTableFormatColumns3
                 Case Is = 6
-                    iTableFormat = 15
+                    iTableFormat = WdTableFormat.wdTableFormatColumns5
                 Case Is = 7
-                    iTableFormat = 16
+                    iTableFormat = WdTableFormat.wdTableFormatGrid1
                 Case Is = 8
-                    iTableFormat = 18
+                    iTableFormat = WdTableFormat.wdTableFormatGrid3
                 Case Is = 9
-                    iTableFormat = 23
+                    iTableFormat = WdTableFormat.wdTableFormatGrid8
                 Case Is = 10
-                    iTableFormat = 35
+                    iTableFormat = WdTableFormat.wdTableFormatContemporary
                 Case Is = 11
-                    iTableFormat = 36
+                    iTableFormat = WdTableFormat.wdTableFormatElegant
                 Case Is = 12
-                    iTableFormat = 37
+                    iTableFormat = WdTableFormat.wdTableFormatProfessional
                 Case Is = 13
-                    iTableFormat = 40
+                    iTableFormat = WdTableFormat.wdTableFormatWeb1
                 Case Else
-                    iTableFormat = 15
+                    iTableFormat = WdTableFormat.wdTableFormatColumns5
             End Select
             oTableFormat = CType(iTableFormat, WdTableFormat)
         Catch ex As Exception

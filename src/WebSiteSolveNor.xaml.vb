@@ -60,7 +60,7 @@ Partial Public Class windowsWebSiteSolveNor
 
             ' ErrorOpening keeps the WebErrorStatus name either way. The status label changes
             ' only when the HTTP status isn't 200.
-            If e.HttpStatusCode <> 200 Then
+            If e.HttpStatusCode <> HttpStatusCode.OK Then
                 lblStatusbar_CurrentStatus.Content = "Openen is niet gelukt"
             End If
         End If

@@ -7,8 +7,8 @@
 Namespace Microsoft.Office.Interop.Word
 
     ''' <summary>
-    ''' The table formats the window offers, with the numbers ConvertIndex2TabelFormat casts to,
-    ''' named after the labels of the table-format combo.
+    ''' The table formats the window offers, under Word's names, with the numbers
+    ''' ConvertIndex2TabelFormat maps the table-format combo to.
     ''' </summary>
     Public Enum WdTableFormat
         wdTableFormatNone = 0
@@ -21,7 +21,7 @@ Namespace Microsoft.Office.Interop.Word
         wdTableFormatGrid1 = 16
         wdTableFormatGrid3 = 18
         wdTableFormatGrid8 = 23
-        wdTableFormatModern = 35
+        wdTableFormatContemporary = 35
         wdTableFormatElegant = 36
         wdTableFormatProfessional = 37
         wdTableFormatWeb1 = 40
