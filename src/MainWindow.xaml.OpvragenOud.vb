@@ -364,7 +364,7 @@ Partial Public Class MainWindow
                                                                     Dim destinationPath As String = IO.Path.Combine(Me.m_strCurrentPath & "Ontvangen\PDF\", Format(Val(strBodyTekst), "000000000000") & " - " & entry.FullName)
                                                                     ' Entries whose combined path leaves Ontvangen\PDF
                                                                     ' are skipped without a message.
-                                                                    If Me.IsPathInFolder(Me.m_strCurrentPath & "Ontvangen\PDF\", destinationPath) Then
+                                                                    If IsPathInsideFolder(Me.m_strCurrentPath & "Ontvangen\PDF\", destinationPath) Then
                                                                         entry.ExtractToFile(destinationPath, True)
 
                                                                         bSomethingExtracted = True
@@ -378,7 +378,7 @@ Partial Public Class MainWindow
                                                         ' SharpZipLib is tried only when the first pass
                                                         ' wrote nothing, because the archive has no .pdf
                                                         ' entry or every entry was rejected by
-                                                        ' IsPathInFolder. If ZipFile.OpenRead throws,
+                                                        ' IsPathInsideFolder. If ZipFile.OpenRead throws,
                                                         ' control goes straight to the catch below and this
                                                         ' fallback is skipped.
                                                         If bSomethingExtracted = False Then
@@ -397,7 +397,7 @@ Partial Public Class MainWindow
                                                                 Dim fileName As String = Me.m_strCurrentPath & "Ontvangen\ZIP\" & Format(Val(Dir(strFullName)), "000000000000") & " - " & ze.Name
                                                                 ' Entries whose path leaves Ontvangen\ZIP are
                                                                 ' skipped without a message.
-                                                                If Not Me.IsPathInFolder(Me.m_strCurrentPath & "Ontvangen\ZIP\", fileName) Then Continue For
+                                                                If Not IsPathInsideFolder(Me.m_strCurrentPath & "Ontvangen\ZIP\", fileName) Then Continue For
 
                                                                 Dim objZipInputStream As Stream = objZip.GetInputStream(ze)
 
@@ -524,7 +524,7 @@ Partial Public Class MainWindow
                                                     ' Entries from a return file are written directly
                                                     ' into m_strCurrentPath. Names that resolve outside
                                                     ' that folder are skipped.
-                                                    If Not Me.IsPathInFolder(Me.m_strCurrentPath, fileName) Then Continue For
+                                                    If Not IsPathInsideFolder(Me.m_strCurrentPath, fileName) Then Continue For
 
                                                     Dim objZipInputStream As Stream = objZip.GetInputStream(ze)
 
@@ -899,19 +899,6 @@ Partial Public Class MainWindow
         Return bOK
     End Function
 
-    ''' <summary>
-    ''' Returns True when strPath, after GetFullPath resolves "." and "..", lies under strFolder. An
-    ''' empty or Nothing folder means the current directory. The trailing separator keeps
-    ''' "C:\A\PDF2\x.pdf" from matching folder "C:\A\PDF". "C:\A\PDF\..\x.pdf" becomes "C:\A\x.pdf"
-    ''' and gives False. The comparison ignores case.
-    ''' </summary>
-    Private Function IsPathInFolder(ByVal strFolder As String, ByVal strPath As String) As Boolean
-        Dim strBase As String = IO.Path.GetFullPath(If(String.IsNullOrEmpty(strFolder), ".", strFolder))
-        If Not strBase.EndsWith(IO.Path.DirectorySeparatorChar.ToString) Then strBase &= IO.Path.DirectorySeparatorChar
-        ' GetFullPath throws on paths it cannot parse. Every caller sits inside a Try, so such an
-        ' entry ends in that block's message box.
-        Return IO.Path.GetFullPath(strPath).StartsWith(strBase, StringComparison.OrdinalIgnoreCase)
-    End Function
 #End Region
 
 End Class
