@@ -60,8 +60,8 @@ Partial Public Class MainWindow
                 ' m_strCurrentPath is concatenated directly, so it must end with a backslash.
                 Dim strNewLocation As String = m_strCurrentPath & "Verzonden\" & strTemp
                 If intNaam > 0 Then
-                    Dim intConversatieID_DeclaratieID As String = itmNew.Declaratie_ID_As_String
-                    Dim blnMove As Boolean = SendToDirectoryArchief(strNewLocation, intConversatieID_DeclaratieID, strTemp)
+                    Dim strDeclaratieID_Dorviren As String = itmNew.Declaratie_ID_As_String
+                    Dim blnMove As Boolean = SendToDirectoryArchief(strNewLocation, strDeclaratieID_Dorviren, strTemp)
                     If blnMove = False Then
                         strMsg2 = "Het bestand '" & strTemp & "'is NIET automatisch verplaatst naar " & m_strCurrentPath & "Archief."
                         ' msgResult now holds OK rather than Yes, so the collection bookkeeping
@@ -236,7 +236,7 @@ Partial Public Class MainWindow
                         End If
                     End With
                     ' The archive list is refilled once per moved file, not once after the loop.
-                    Dim blnVulLijstVerzondenDeclaraties_Archief = Await VulLijstVerzondenDeclaraties_Archief()
+                    Await VulLijstVerzondenDeclaraties_Archief()
 
                 End If
                 ' This check runs for every selected item, including files that were skipped.
