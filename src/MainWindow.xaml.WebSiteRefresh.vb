@@ -137,9 +137,6 @@ Partial Public Class MainWindow
         Dim strTextCheckIsAlive As String = String.Empty
 
         Try
-            Dim bCheckIsAlive As Boolean = False
-            Dim strErrorMessage As String = String.Empty
-
             Await WaitingProgressBar_Show()
 
 
@@ -150,7 +147,7 @@ Partial Public Class MainWindow
             If x509ClientCertificaat_Dorviren Is Nothing Then
                 Me.WaitingProgressBar_Hide()
                 ' A missing certificate returns False with no message and no status text.
-                Return bCheckIsAlive
+                Return False
             End If
 
             strTextCheckIsAlive += " beveiligde verbinding maken met Dorviren... testen verbinding..."
